@@ -1,0 +1,10 @@
+#!/usr/bin/env bash
+# Builds App.dll into web/bin and puts the page's client libraries from npm into web/Scripts.
+set -euo pipefail
+cd "$(dirname "$0")/.."
+[ -d node_modules/jquery ] || npm ci --no-audit --no-fund
+mkdir -p web/Scripts
+cp node_modules/jquery/jquery.min.js web/Scripts/jquery.min.js
+cp node_modules/jquery-ui/jquery-ui.js web/Scripts/jquery-ui.js
+rm -rf web/Scripts/cupertino && cp -r node_modules/jquery-ui/themes/cupertino web/Scripts/cupertino
+dotnet build src/App.vbproj -nologo -v q -clp:ErrorsOnly
