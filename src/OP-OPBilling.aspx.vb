@@ -5,7 +5,7 @@ Imports System.IO
 Imports System.Web
 Imports System.Web.UI.WebControls
 Imports System.Web.UI.HtmlControls
-Imports Cylaza.Sysatro.CAS.Domain
+Imports Cylaza.Mediware.CAS.Domain
 
 Partial Public Class OP_OPBilling
     Inherits System.Web.UI.Page

@@ -1,8 +1,8 @@
 Imports System
 Imports System.Data
 Imports System.Data.SqlClient
-Imports Cylaza.Sysatro.CAS.SqlDataLayer
-Imports Cylaza.Sysatro.CAS.Domain
+Imports Cylaza.Mediware.CAS.SqlDataLayer
+Imports Cylaza.Mediware.CAS.Domain
 Imports System.Web.UI.WebControls
 Imports System.Globalization
 Imports System.IO

@@ -10,8 +10,8 @@ Imports System.Web.Script.Serialization
 Imports Microsoft.VisualBasic
 Imports System.Web.Configuration
 Imports System.Data
-Imports Cylaza.Sysatro.CAS.Core
-Imports Cylaza.Sysatro.CAS.Domain
+Imports Cylaza.Mediware.CAS.Core
+Imports Cylaza.Mediware.CAS.Domain
 
 
 Partial Class OP_OPBilling
