@@ -9,10 +9,10 @@ Imports Cylaza.Mediware.CAS.Domain
 
 Partial Public Class OP_OPBilling
     Inherits System.Web.UI.Page
-    Private OPBillBLL As OPBillBLL
+    Private OPBillBLL As New OPBillBLL
     Private decimalCount As Decimal
-    Dim _DtData As DataTable
-    Dim _registrationBLL As RegistrationBLL
+    Dim _DtData As New DataTable
+    Dim _registrationBLL As New RegistrationBLL
 
     Protected WithEvents hidrpcslno As HtmlInputHidden
     Protected WithEvents txtPatientID As HtmlInputText

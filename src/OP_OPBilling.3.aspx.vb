@@ -123,4 +123,12 @@ Partial Public Class OP_OPBilling
 
 #End Region
 
+    ''' <summary>
+    ''' Binds the procedure grid to an empty table, so only its header and entry row show.
+    ''' </summary>
+    Private Sub FillRepeater(ByVal rpcslno As String)
+        RptProcedReq.DataSource = New DataTable
+        RptProcedReq.DataBind()
+    End Sub
+
 End Class

@@ -440,5 +440,17 @@ Partial Public Class OP_OPBilling
 
     End Sub
 
+    ''' <summary>
+    ''' After a lookup the bill is a new one: the header fields that opening a saved bill locked
+    ''' are open again, except on the OP console's path, which keeps them locked.
+    ''' </summary>
+    Private Sub editenable()
+        If hdfrom.Value <> "op" Then
+            ddlBill.Enabled = True
+            txtPatientID.Disabled = False
+            txtSalutation.Disabled = False
+            txtPatientName.Disabled = False
+        End If
+    End Sub
 
 End Class

@@ -88,4 +88,22 @@ Partial Class OP_OPBilling
     Protected WithEvents lblretnamt As Global.System.Web.UI.HtmlControls.HtmlGenericControl
     Protected WithEvents txtreturnamt As Global.System.Web.UI.HtmlControls.HtmlInputText
 
+    Protected WithEvents ddlBank As Global.System.Web.UI.WebControls.DropDownList
+    Protected WithEvents hidOrgAdvance As Global.System.Web.UI.HtmlControls.HtmlInputHidden
+    Protected WithEvents Head1 As Global.System.Web.UI.HtmlControls.HtmlHead
+    Protected WithEvents form1 As Global.System.Web.UI.HtmlControls.HtmlForm
+    Protected WithEvents ScriptManager1 As Global.System.Web.UI.ScriptManager
+    Protected WithEvents updateProgress1 As Global.System.Web.UI.UpdateProgress
+    Protected WithEvents UpdatePanel5 As Global.System.Web.UI.UpdatePanel
+    Protected WithEvents divadvance As Global.System.Web.UI.HtmlControls.HtmlGenericControl
+    Protected WithEvents btnItemadd As Global.System.Web.UI.WebControls.Button
+    Protected WithEvents btnPatientSearch As Global.System.Web.UI.HtmlControls.HtmlInputButton
+    Protected WithEvents setsearchvalueBtn As Global.System.Web.UI.WebControls.Button
+    Protected WithEvents hdptno As Global.System.Web.UI.HtmlControls.HtmlInputHidden
+    Protected WithEvents hidBilldate As Global.System.Web.UI.HtmlControls.HtmlInputHidden
+    Protected WithEvents hidDecimal As Global.System.Web.UI.HtmlControls.HtmlInputHidden
+    Protected WithEvents hidRateedit As Global.System.Web.UI.HtmlControls.HtmlInputHidden
+    Protected WithEvents hidSettlement As Global.System.Web.UI.HtmlControls.HtmlInputHidden
+    Protected WithEvents lblBillMode As Global.System.Web.UI.HtmlControls.HtmlGenericControl
+
 End Class

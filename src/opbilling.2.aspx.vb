@@ -287,5 +287,15 @@ Partial Class OP_OPBilling
             SaveBilling = Nothing
         End Try
     End Function
+
+    ''' <summary>
+    ''' The financial year, April to March, of the bill date shown, e.g. "2026-2027".
+    ''' </summary>
+    Private Function GetFinYear() As String
+        Dim billDate As Date
+        _genFun.ConvertToDate(lblBillDate.InnerText, billDate, "dd/MM/yyyy")
+        Dim startYear As Integer = IIf(billDate.Month >= 4, billDate.Year, billDate.Year - 1)
+        Return startYear & "-" & (startYear + 1)
+    End Function
 #End Region
 End Class

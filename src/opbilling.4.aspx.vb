@@ -11,7 +11,7 @@ Partial Class OP_OPBilling
     Inherits System.Web.UI.Page
     Implements System.Web.SessionState.IRequiresSessionState
 
-    Private _genFun As GenFunction
+    Private _genFun As New GenFunction
 
     Protected WithEvents hdnTaxRt As Global.System.Web.UI.HtmlControls.HtmlInputHidden
     Protected WithEvents ddlBill As Global.System.Web.UI.WebControls.DropDownList

@@ -24,6 +24,55 @@ Imports System.Web
 Partial Class OP_OPBilling
     Inherits System.Web.UI.Page
 #Region "Page Load"
+    ''' <summary>
+    ''' Reads the billing parameters on every request, since decimalCount is not kept between
+    ''' requests. On the first request it fills the lists, starts a new bill and, when the OP
+    ''' console opened the page, takes its query values and looks the patient up.
+    ''' </summary>
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Dim dtParam As DataTable = _registrationBLL.GetParamData(Session("HoCode").ToString)
+        If dtParam.Rows.Count > 0 Then decimalCount = dtParam.Rows(0)("opn_decimals")
+        If IsPostBack Then Exit Sub
+        If dtParam.Rows.Count > 0 Then
+            hidRateedit.Value = dtParam.Rows(0)("opc_rateedit").ToString
+            hidSettlement.Value = dtParam.Rows(0)("opc_settlement").ToString
+            hdnUserShift.Value = dtParam.Rows(0)("opc_usershift").ToString
+            hdnTaxMode.Value = dtParam.Rows(0)("opc_taxmode").ToString
+            hdnTaxonNet.Value = dtParam.Rows(0)("opc_taxonnet").ToString
+            hdnOrgTaxonNet.Value = hdnTaxonNet.Value
+        End If
+        hidDecimal.Value = decimalCount
+        ddlBill.Items.Add(New ListItem("OP", "O"))
+        ddlBill.Items.Add(New ListItem("Cash", "C"))
+        ddlBill.Items.Add(New ListItem("Credit", "R"))
+        ddlBill.Items.Add(New ListItem("Complimentary", "M"))
+        ddlBankpymt.Items.Add(New ListItem("--Select--", "0"))
+        For Each row As DataRow In OPBillBLL.GetBankPaymentModes().Rows
+            ddlBankpymt.Items.Add(New ListItem(row("bpc_desc").ToString, row("bpc_type").ToString & "," & row("bp_code").ToString))
+        Next
+        ddlBank.DataSource = OPBillBLL.GetBanks() : ddlBank.DataTextField = "bkc_name" : ddlBank.DataValueField = "bkc_code" : ddlBank.DataBind()
+        ddlSwipe.Items.Add(New ListItem("--Select--", "0"))
+        For Each row As DataRow In OPBillBLL.GetSwipeMachines().Rows
+            ddlSwipe.Items.Add(New ListItem(row("swc_desc").ToString, row("bkc_code").ToString & "," & row("sw_code").ToString))
+        Next
+        For Each row As DataRow In OPBillBLL.GetDiscountAuthorities().Rows
+            DdlAuthority.Items.Add(New ListItem(row("dac_desc").ToString, row("da_code").ToString))
+        Next
+        If Request("from") <> "op" Then
+            Session("OutletCode") = Session("BLCode")
+            Session("CounterCode") = Session("OpCounter")
+        End If
+        Clear()
+        If Request("from") = "op" Then
+            hdfrom.Value = "op"
+            txtPatientID.Value = Request("ptno") : hdptno.Value = Request("ptno")
+            hdnopcslno.Value = Request("opcslno") : hdnopno.Value = Request("opno")
+            hidrpcslno.Value = Request("rpcslno") : hdrpcslno.Value = Request("rpcslno")
+            btnPatientSearch_ServerClick(sender, e)
+        Else
+            DisableControls()
+        End If
+    End Sub
 #End Region
 
 #Region "Methods"

@@ -153,7 +153,7 @@ Partial Class OP_OPBilling
                     End If
 
                     If (CType(ifoccontrol.FindControl("txtDiscAuthority"), HtmlInputText).Value <> "" Or
-                        CType(ifoccontrol.FindControl("txtDiscountCategory"), HtmlInputText).Value <> "") And Convert.ToDouble(CType(ifoccontrol.FindControl("txtDiscAuthority"), HtmlInputText).Value <> "") = 0 Then
+                        CType(ifoccontrol.FindControl("txtDiscountCategory"), HtmlInputText).Value <> "") And Convert.ToDouble(Val(CType(ifoccontrol.FindControl("txtDiscAmount"), HtmlInputText).Value)) = 0 Then
                         _genFun.RunScript(Me, "ShowError('Warning','Enter discount amount');", False)
                         CType(ifoccontrol.FindControl("txtDiscAmount"), HtmlInputText).Focus()
                         If CType(ifoccontrol.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then

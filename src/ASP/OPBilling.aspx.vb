@@ -282,6 +282,7 @@ Partial Public Class op_opbilling_aspx
         ' the theme.
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.ID = "setsearchvalueBtn"
+        AddHandler ctrl.Click, AddressOf Me.setsearchvalueBtn_Click
         ' display: none keeps the button in the rendered page, unlike Visible = False, so script
         ' can still find it and trigger its postback.
         CType(ctrl, IAttributeAccessor).SetAttribute("Style", "display: none")
@@ -312,6 +313,7 @@ Partial Public Class op_opbilling_aspx
         ' Any change of selection submits the page at once, so the server sees the new bill choice
         ' without a separate button.
         ctrl.AutoPostBack = True
+        AddHandler ctrl.SelectedIndexChanged, AddressOf Me.ddlBill_SelectedIndexChanged
         Return ctrl
     End Function
 
@@ -352,6 +354,7 @@ Partial Public Class op_opbilling_aspx
         Me.btnPatientSearch = ctrl
         ctrl.TemplateControl = Me
         ctrl.ID = "btnPatientSearch"
+        AddHandler ctrl.ServerClick, AddressOf Me.btnPatientSearch_ServerClick
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "button")
         ctrl.Value = "button"
         CType(ctrl, IAttributeAccessor).SetAttribute("style", "display: none;")

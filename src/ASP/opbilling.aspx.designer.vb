@@ -44,44 +44,9 @@ Partial Public Class op_opbilling_aspx
     Protected WithEvents hdnisadv As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
-    '''hidTotalAdvance control.
-    '''</summary>
-    Protected WithEvents hidTotalAdvance As Global.System.Web.UI.HtmlControls.HtmlInputHidden
-
-    '''<summary>
-    '''hidAdvanceSettle control.
-    '''</summary>
-    Protected WithEvents hidAdvanceSettle As Global.System.Web.UI.HtmlControls.HtmlInputHidden
-
-    '''<summary>
     '''btnAdvanceSplit control.
     '''</summary>
     Protected WithEvents btnAdvanceSplit As Global.System.Web.UI.HtmlControls.HtmlInputButton
-
-    '''<summary>
-    '''hidadvance control.
-    '''</summary>
-    Protected WithEvents hidadvance As Global.System.Web.UI.HtmlControls.HtmlInputHidden
-
-    '''<summary>
-    '''hidOrgAdvance control.
-    '''</summary>
-    Protected WithEvents hidOrgAdvance As Global.System.Web.UI.HtmlControls.HtmlInputHidden
-
-    '''<summary>
-    '''btValidate control.
-    '''</summary>
-    Protected WithEvents btValidate As Global.System.Web.UI.HtmlControls.HtmlInputButton
-
-    '''<summary>
-    '''chkAdvNotReq control.
-    '''</summary>
-    Protected WithEvents chkAdvNotReq As Global.System.Web.UI.WebControls.CheckBox
-
-    '''<summary>
-    '''grdAdvance control.
-    '''</summary>
-    Protected WithEvents grdAdvance As Global.System.Web.UI.WebControls.Repeater
 
     <DebuggerNonUserCode>
     Private Sub __BuildControl__control136(ByVal __ctrl As Control)
@@ -262,6 +227,7 @@ Partial Public Class op_opbilling_aspx
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "button")
         ctrl.ID = "btnAdvanceSplit"
+        AddHandler ctrl.ServerClick, AddressOf Me.btnAdvanceSplit_ServerClick
         CType(ctrl, IAttributeAccessor).SetAttribute("style", "display:none")
         Return ctrl
     End Function
@@ -292,6 +258,7 @@ Partial Public Class op_opbilling_aspx
         btValidate = ctrl
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "button")
         ctrl.ID = "btValidate"
+        AddHandler ctrl.ServerClick, AddressOf Me.btValidate_ServerClick
         ctrl.Value = "Select"
         CType(ctrl, IAttributeAccessor).SetAttribute("class", "NewButton")
         CType(ctrl, IAttributeAccessor).SetAttribute("style", "display: none")
