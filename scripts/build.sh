@@ -5,6 +5,7 @@ cd "$(dirname "$0")/.."
 [ -d node_modules/jquery ] || npm ci --no-audit --no-fund
 mkdir -p web/Scripts
 cp node_modules/jquery/jquery.min.js web/Scripts/jquery.min.js
-cp node_modules/jquery-ui/jquery-ui.js web/Scripts/jquery-ui.js
+# The npm build of jQuery UI starts with a CommonJS require of jquery; the browser has jQuery global.
+sed '1{/require(/d}' node_modules/jquery-ui/jquery-ui.js > web/Scripts/jquery-ui.js
 rm -rf web/Scripts/cupertino && cp -r node_modules/jquery-ui/themes/cupertino web/Scripts/cupertino
 dotnet build src/App.vbproj -nologo -v q -clp:ErrorsOnly

@@ -15,7 +15,7 @@ export MONO_IOMAP=all
 nohup fastcgi-mono-server4 /applications=/:"$root/web" /socket=tcp:127.0.0.1:9000 > "$run/fastcgi.log" 2>&1 &
 nginx -c "$run/nginx.conf"
 for i in $(seq 1 60); do
-  curl -s -o /dev/null http://127.0.0.1:8080/OP/OPBilling.aspx && break
+  case $(curl -s -o /dev/null -w "%{http_code}" http://127.0.0.1:8080/OP/OPBilling.aspx) in 000|502) ;; *) break ;; esac
   sleep 1
 done
 echo "Open http://127.0.0.1:8080/OP/OPBilling.aspx"

@@ -145,7 +145,7 @@ Partial Class OP_OPBilling
                     Else
                         strbill = UpdateBilling()
 
-                        If strbill <> "" Then
+                        If strbill <> "" And strbill <> "False" Then
                             setsearchvalueBtn_Click(sender, e)
                             Clear()
                             _genFun.RunScript(Me, "ShowError('Info','Data Updated Successfully');$('#btSave').removeAttr('disabled');$('#divLoading').css('display', 'none');", False)
@@ -175,7 +175,7 @@ Partial Class OP_OPBilling
                     Else
                         strbill = DeleteBilling()
 
-                        If strbill <> "" Then
+                        If strbill <> "" And strbill <> "False" Then
                             Clear()
                             setsearchvalueBtn_Click(sender, e)
                             Clear() 'clear
