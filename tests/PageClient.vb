@@ -1,7 +1,6 @@
 Imports System.Net
 Imports System.Net.Http
 Imports System.Text.RegularExpressions
-Imports System.Web
 
 ''' <summary>
 ''' Drives the started billing page over HTTP as a browser does: one session (cookie), the last
@@ -29,7 +28,7 @@ Public Class PageClient
         form("__EVENTTARGET") = target
         form("__EVENTARGUMENT") = argument
         Dim action As String = Regex.Match(Html, "<form[^>]*action=""([^""]*)""").Groups(1).Value
-        Dim url As String = New Uri(New Uri(PageUrl), HttpUtility.HtmlDecode(action)).ToString()
+        Dim url As String = New Uri(New Uri(PageUrl), WebUtility.HtmlDecode(action)).ToString()
         Load(_client.PostAsync(url, New FormUrlEncodedContent(form)).Result)
         Return Me
     End Function
@@ -65,7 +64,7 @@ Public Class PageClient
                     If chosen IsNot Nothing Then Fields(name) = Attr(chosen.Groups(1).Value, "value")
                 Case "textarea"
                     Dim start As Integer = tag.Index + tag.Length
-                    Fields(name) = HttpUtility.HtmlDecode(Html.Substring(start, Html.IndexOf("</textarea>", start, StringComparison.OrdinalIgnoreCase) - start))
+                    Fields(name) = WebUtility.HtmlDecode(Html.Substring(start, Html.IndexOf("</textarea>", start, StringComparison.OrdinalIgnoreCase) - start))
                 Case Else
                     Fields(name) = Attr(attrs, "value")
             End Select
@@ -73,7 +72,7 @@ Public Class PageClient
     End Sub
 
     Private Shared Function Attr(attrs As String, name As String) As String
-        Return HttpUtility.HtmlDecode(Regex.Match(attrs, "\s" & name & "=""([^""]*)""", RegexOptions.IgnoreCase).Groups(1).Value)
+        Return WebUtility.HtmlDecode(Regex.Match(attrs, "\s" & name & "=""([^""]*)""", RegexOptions.IgnoreCase).Groups(1).Value)
     End Function
 
     ''' <summary>The value of the input whose id is given.</summary>
@@ -85,11 +84,11 @@ Public Class PageClient
     ''' <summary>The text inside the element whose id is given.</summary>
     Public Function Text(id As String) As String
         Dim tag As Match = Regex.Match(Html, "<(\w+)\b[^>]*\sid=""" & id & """[^>]*>(.*?)</\1>", RegexOptions.Singleline)
-        Return HttpUtility.HtmlDecode(tag.Groups(2).Value).Trim()
+        Return WebUtility.HtmlDecode(tag.Groups(2).Value).Trim()
     End Function
 
-    ''' <summary>The messages the page asked ShowError to show.</summary>
+    ''' <summary>The messages the server asked ShowError to show (its scripts follow the head's).</summary>
     Public Function Messages() As List(Of String)
-        Return Regex.Matches(Html, "ShowError\('[^']*',\s*'((?:[^'\\]|\\.)*)'\)").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
+        Return Regex.Matches(Html.Substring(Html.IndexOf("</head>")), "ShowError\('[^']*',\s*'((?:[^'\\]|\\.)*)'\)").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
     End Function
 End Class
