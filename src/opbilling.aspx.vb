@@ -58,10 +58,6 @@ Partial Class OP_OPBilling
         For Each row As DataRow In OPBillBLL.GetDiscountAuthorities().Rows
             DdlAuthority.Items.Add(New ListItem(row("dac_desc").ToString, row("da_code").ToString))
         Next
-        If Request("from") <> "op" Then
-            Session("OutletCode") = Session("BLCode")
-            Session("CounterCode") = Session("OpCounter")
-        End If
         Clear()
         If Request("from") = "op" Then
             hdfrom.Value = "op"
@@ -70,6 +66,8 @@ Partial Class OP_OPBilling
             hidrpcslno.Value = Request("rpcslno") : hdrpcslno.Value = Request("rpcslno")
             btnPatientSearch_ServerClick(sender, e)
         Else
+            Session("OutletCode") = Session("BLCode")
+            Session("CounterCode") = Session("OpCounter")
             DisableControls()
         End If
     End Sub
