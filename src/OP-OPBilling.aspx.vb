@@ -213,7 +213,9 @@ Partial Public Class OP_OPBilling
                         newRow("Balance") = FormatNumber(tmpAdv, Convert.ToInt32(decimalCount), TriState.UseDefault, TriState.UseDefault, TriState.False)
                         newRow("Advance") = FormatNumber(0, Convert.ToInt32(decimalCount), TriState.UseDefault, TriState.UseDefault, TriState.False)
                     End If
-                Else
+                ElseIf Val(hidadvance.Value) = 0 Then
+                    ' A saved bill that took no advance: its stored allocations are all 0, so the
+                    ' first receipt that covers the amount due is offered for it.
                     If (tmpAdv >= totNet) Then
                         newRow("Advance") = FormatNumber(totNet, Convert.ToInt32(decimalCount), TriState.UseDefault, TriState.UseDefault, TriState.False)
                         _Settled = _Settled + totNet

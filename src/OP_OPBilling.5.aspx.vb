@@ -64,7 +64,7 @@ Partial Class OP_OPBilling
 			If Val(hidadvance.Value) > 0 Then
 				For j As Integer = 0 To grdAdvance.Items.Count - 1
 					Dim oAdvancedetails As New BillingDto
-					If DirectCast(grdAdvance.Items(j).FindControl("txtadvanceas"), System.Web.UI.HtmlControls.HtmlInputText).Value > 0 Then
+					If Val(DirectCast(grdAdvance.Items(j).FindControl("txtadvanceas"), System.Web.UI.HtmlControls.HtmlInputText).Value) > 0 Then
 						oAdvancedetails.Ar_Slno = (DirectCast(grdAdvance.Items(j).FindControl("hdnarslno"), HtmlControls.HtmlInputHidden)).Value
 						oAdvancedetails.Oac_Amount = (DirectCast(grdAdvance.Items(j).FindControl("txtadvanceas"), HtmlControls.HtmlInputText)).Value
 						lstAdvancedetails.Add(oAdvancedetails)

@@ -179,6 +179,8 @@ Partial Public Class OP_OPBilling
 
                     oStringFunction.RunScript(Me, "ShowError('Warning() ','Enter patient no .');", False)
                     txtPatientID.Focus()
+                    oStringFunction.RunScript(Me, "$('#divLoading').css('display', 'none');", True)
+                    Exit Sub
                 End If
                 If hdfrom.Value <> "op" Then
                     Dim DeadPatientCount As String = ""

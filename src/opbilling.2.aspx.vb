@@ -152,7 +152,7 @@ Partial Class OP_OPBilling
             If Val(hidadvance.Value) > 0 Then
                 For i As Integer = 0 To grdAdvance.Items.Count - 1
                     oBillingDto = New BillingDto
-                    If CType(grdAdvance.Items(i).FindControl("txtadvanceas"), HtmlControls.HtmlInputText).Value > 0 Then
+                    If Val(CType(grdAdvance.Items(i).FindControl("txtadvanceas"), HtmlControls.HtmlInputText).Value) > 0 Then
                         oBillingDto.Ar_Slno = CType(grdAdvance.Items(i).FindControl("hdnarslno"), HtmlControls.HtmlInputHidden).Value
                         oBillingDto.Oac_Amount = CType(grdAdvance.Items(i).FindControl("txtadvanceas"), HtmlControls.HtmlInputText).Value
                         oarAmtList.Add(oBillingDto)

@@ -54,7 +54,7 @@ Partial Class OP_OPBilling
         End If
         ' Argument order is description, code, four blanks, percentage, split percentage. Both
         ' branches reach this call, so the client always gets a value for each field.
-        _genFun.RunScript(Me, "InsertTaxDetails('" & hidDefTaxDesc.Value & "', '" & hidDefTaxCode.Value & "', '', '', '', '', '" & hidDefTaxPerc.Value & "', '" & hidDefTaxSplitPerc.Value & "');", True)
+        _genFun.RunScript(Me, "InsertTaxDetails('" & System.Web.HttpUtility.JavaScriptStringEncode(hidDefTaxDesc.Value) & "', '" & System.Web.HttpUtility.JavaScriptStringEncode(hidDefTaxCode.Value) & "', '', '', '', '', '" & System.Web.HttpUtility.JavaScriptStringEncode(hidDefTaxPerc.Value) & "', '" & System.Web.HttpUtility.JavaScriptStringEncode(hidDefTaxSplitPerc.Value) & "');", True)
     End Sub
 
     Private Sub EditDelRights()

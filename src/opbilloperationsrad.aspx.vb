@@ -165,6 +165,7 @@ Partial Class OP_OPBilling
                     ElseIf Convert.ToDecimal(IIf(CType(ifoccontrol.FindControl("txtDiscPercentage"), HtmlInputText).Value <> "", CType(ifoccontrol.FindControl("txtDiscPercentage"), HtmlInputText).Value, 0)) = 0 Or Convert.ToDecimal(IIf(CType(ifoccontrol.FindControl("txtDiscAmount"), HtmlInputText).Value <> "", CType(ifoccontrol.FindControl("txtDiscAmount"), HtmlInputText).Value, 0)) = 0 Then
 
                     Else
+                        EditDelRights()
                         If hfDiscountEditable.Value = "Y" Then
                             Dim obj As New Cylaza.Mediware.CAS.Domain.OPBillBLL
                             Dim DtDiscount As New DataTable
@@ -595,6 +596,16 @@ Partial Class OP_OPBilling
                             newRow("ItemSlno") = CType(RptProcedReqitem.Items(SlNo).FindControl("lblslno"), Label).Text
                             newRow("RPC_CNT") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidRPCCNT"), HtmlInputHidden).Value
                             newRow("RPC_CODE") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidRPCCODE"), HtmlInputHidden).Value
+                            newRow("Approval") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidApproval"), HtmlInputHidden).Value
+                            newRow("Status") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidStatus"), HtmlInputHidden).Value
+                            newRow("OrgDisc%") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidDiscper"), HtmlInputHidden).Value
+                            newRow("OrgDed%") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidDeductper"), HtmlInputHidden).Value
+                            newRow("OrgDeduct") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidDeductamt"), HtmlInputHidden).Value
+                            newRow("OrgCo%") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidCopayper"), HtmlInputHidden).Value
+                            newRow("OrgBasedOn") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidBasedOn"), HtmlInputHidden).Value
+                            newRow("Actrate") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidrate"), HtmlInputHidden).Value
+                            newRow("Schrate") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidSchrate"), HtmlInputHidden).Value
+                            newRow("Rateedit") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidProrateedit"), HtmlInputHidden).Value
                             newRow("Show") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidShow"), HtmlInputHidden).Value
                             newRow("Alias") = CType(RptProcedReqitem.Items(SlNo).FindControl("lblAlias"), Label).Text
 
@@ -640,6 +651,16 @@ Partial Class OP_OPBilling
                                 newRow("ItemSlno") = CType(RptProcedReqitem.Items(SlNo).FindControl("lblslno"), Label).Text
                                 newRow("RPC_CNT") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidRPCCNT"), HtmlInputHidden).Value
                                 newRow("RPC_CODE") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidRPCCODE"), HtmlInputHidden).Value
+                                newRow("Approval") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidApproval"), HtmlInputHidden).Value
+                                newRow("Status") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidStatus"), HtmlInputHidden).Value
+                                newRow("OrgDisc%") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidDiscper"), HtmlInputHidden).Value
+                                newRow("OrgDed%") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidDeductper"), HtmlInputHidden).Value
+                                newRow("OrgDeduct") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidDeductamt"), HtmlInputHidden).Value
+                                newRow("OrgCo%") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidCopayper"), HtmlInputHidden).Value
+                                newRow("OrgBasedOn") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidBasedOn"), HtmlInputHidden).Value
+                                newRow("Actrate") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidrate"), HtmlInputHidden).Value
+                                newRow("Schrate") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidSchrate"), HtmlInputHidden).Value
+                                newRow("Rateedit") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidProrateedit"), HtmlInputHidden).Value
                                 newRow("Show") = CType(RptProcedReqitem.Items(SlNo).FindControl("hidShow"), HtmlInputHidden).Value
                                 newRow("Alias") = CType(RptProcedReqitem.Items(SlNo).FindControl("lblAlias"), Label).Text
                                 If e.CommandArgument = CType(RptProcedReqitem.Items(SlNo).FindControl("lblslno"), Label).Text Then

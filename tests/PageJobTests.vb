@@ -131,11 +131,13 @@ Public Class PageJobTests
         Assert.Equal("P001", page.Value("RptProcedReq_ctl03_hidFootprocedureCode"))
         Dim edited = Line(page, "P001", "Consultation", "3", "300")
         edited("RptProcedReq$ctl03$hidFootItemSlno") = "1"
+        edited("RptProcedReq$ctl03$hidFootSchrate") = "300"
         AddLine(page, edited)
         Assert.Equal("3", page.Text("RptProcedReq_ctl01_lblunit_0"))
         Assert.Equal("1150.00", page.Text("lblGross"))
         page.Press("RptProcedReq$ctl02$imgDelete", image:=True)
         Assert.Equal("900.00", page.Text("lblGross"))
+        Assert.Equal("300", page.Value("RptProcedReq_ctl01_hidSchrate_0"))
         Assert.DoesNotContain("ECG", page.Html.Substring(page.Html.IndexOf("</head>")))
         page.Press("RptProcedReq$ctl02$ImageButton4", Vals("RptProcedReq$ctl02$TxtProcedurelist", "typed"), image:=True)
         Assert.Equal("", page.Value("RptProcedReq_ctl02_TxtProcedurelist"))
@@ -149,11 +151,15 @@ Public Class PageJobTests
         Assert.Equal("0", page.Text("lblPatientPay"))
     End Sub
 
+    ''' <summary>The advance taken from each receipt, then the footer's total.</summary>
+    Private Shared Function Advances(page As PageClient) As String()
+        Return Regex.Matches(page.Html, "id=""grdAdvance_ctl\d+_txt(?:advanceas|totaladvance)[^""]*""[^>]*value=""([^""]*)""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToArray()
+    End Function
+
     <Fact>
     Public Sub AppliesAdvancesInOrder()
         Dim page = NewBill("000001", "P004", "2", "400").Post("btnAdvanceSplit", Vals("hidAdvanceSettle", "S"))
-        Assert.Equal({"750.00", "50.00"}, Regex.Matches(page.Html, "id=""grdAdvance_ctl\d+_txtadvanceas[^""]*""[^>]*value=""([^""]*)""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToArray())
-        Assert.Contains("value=""800.00""", Regex.Match(page.Html, "<input[^>]*txttotaladvance[^>]*>").Value)
+        Assert.Equal({"750.00", "50.00", "800.00"}, Advances(page))
     End Sub
 
     <Fact>
@@ -173,7 +179,21 @@ Public Class PageJobTests
         Assert.StartsWith("H01", serial)
         Assert.NotEqual(number, page.Text("lblBillNo"))
         Assert.Equal(number, OpenBill(serial).Text("lblBillNo"))
+        Dim withAdvance = SaveWithAdvance()
+        Assert.Contains("Data Saved Successfully.Do you want to Print?", withAdvance.Html)
+        CancelBill(withAdvance.Value("hidrpcslno"))
     End Sub
+
+    ''' <summary>Cancels a bill, which gives its advance back to the receipts.</summary>
+    Private Shared Sub CancelBill(serial As String)
+        OpenBill(serial).Post("btnadvsav", Vals("hdnedit", "D", "hdnreason", "Test done"))
+    End Sub
+
+    ''' <summary>Saves a bill of 300 paid 100 from the second advance receipt, the first one's box left empty.</summary>
+    Private Shared Function SaveWithAdvance() As PageClient
+        Return NewBill("000001", "P001", "1", "300").Post("btnAdvanceSplit", Vals("hidAdvanceSettle", "")) _
+            .Post("btnadvsav", Vals("hdnedit", "S", "hidadvance", "100", "grdAdvance$ctl01$txtadvanceas", "", "grdAdvance$ctl02$txtadvanceas", "100"))
+    End Function
 
     <Fact>
     Public Sub SaveRefusesWhatIsMissing()
@@ -193,13 +213,18 @@ Public Class PageJobTests
         Assert.Equal("E", page.Value("hdnedit"))
         Assert.NotEmpty(page.Text("RptProcedReq_ctl02_lblprocedure_1"))
         Assert.Equal("Cancelled", OpenBill("H012025000003").Text("lblcancel"))
-        Assert.Equal("Settled Bill", OpenBill("H012025000002").Text("lblcancel"))
+        Dim settled = OpenBill("H012025000002")
+        Assert.Equal("Settled Bill", settled.Text("lblcancel"))
+        Assert.Equal({"250.00", "0.00", "250.00"}, Advances(settled))
         Assert.Equal("Refunded Amount 100.00", OpenBill("H012025000004").Text("lblcancel"))
     End Sub
 
     <Fact>
     Public Sub UpdatesASavedBill()
         Assert.Contains("Data Updated Successfully", OpenBill("H012025000001").Post("btnadvsav", Vals("hdnedit", "E")).Messages())
+        Dim serial = SaveWithAdvance().Value("hidrpcslno")
+        Assert.Contains("Data Updated Successfully", OpenBill(serial).Post("btnadvsav", Vals("hdnedit", "E", "grdAdvance$ctl01$txtadvanceas", "", "grdAdvance$ctl02$txtadvanceas", "100")).Messages())
+        CancelBill(serial)
         Assert.Contains("Cannot edit cash close is done", OpenBill("H012025000005").Post("btnadvsav", Vals("hdnedit", "E")).Messages())
         Assert.Contains("Cannot edit, Already Cancelled", OpenBill("H012025000003").Post("btnadvsav", Vals("hdnedit", "E")).Messages())
     End Sub

@@ -690,9 +690,10 @@ Partial Public Class op_opbilling_aspx
         Dim Container As System.Web.UI.WebControls.RepeaterItem
         Container = CType(__ctrl.BindingContainer, System.Web.UI.WebControls.RepeaterItem)
 
-        ' Any Show value other than "Y" disables the button. A disabled ImageButton renders with
-        ' the disabled attribute, so the browser does not post a click for that row.
-        __ctrl.Enabled = IIf(Container.DataItem("Show") = "Y", True, False)
+        ' Any Show value other than "Y", a null included, disables the button. A disabled
+        ' ImageButton renders with the disabled attribute, so the browser does not post a click
+        ' for that row.
+        __ctrl.Enabled = IIf(Convert.ToString(Container.DataItem("Show")) = "Y", True, False)
 
         ' ItemSlno identifies the row to the EditRow command. Convert.ToString returns an empty
         ' string for a null or DBNull value, so a row with no serial number posts back an empty

@@ -62,9 +62,9 @@ Partial Public Class op_opbilling_aspx
         ' As with the hidden Show field, this binding works only inside a RepeaterItem.
         Dim Container As System.Web.UI.WebControls.RepeaterItem = CType(__ctrl.BindingContainer, System.Web.UI.WebControls.RepeaterItem)
         ' The button is enabled only when the row's Show value equals "Y". Any other value,
-        ' including an empty one, renders the row's delete button disabled, so such rows cannot
-        ' raise DeleteRow.
-        __ctrl.Enabled = CType(IIf(Container.DataItem("Show") = "Y", True, False), Boolean)
+        ' including an empty one or a null, renders the row's delete button disabled, so such rows
+        ' cannot raise DeleteRow.
+        __ctrl.Enabled = CType(IIf(Convert.ToString(Container.DataItem("Show")) = "Y", True, False), Boolean)
         ' ItemSlno travels as the command argument, so the DeleteRow handler sees which row was
         ' clicked as a string. It is formatted with the current culture, so the handler must parse
         ' it the same way.
