@@ -185,9 +185,9 @@ Public Class PageJobTests
     End Sub
 
     ''' <summary>Cancels a bill, which gives its advance back to the receipts.</summary>
-    Private Shared Sub CancelBill(serial As String)
-        OpenBill(serial).Post("btnadvsav", Vals("hdnedit", "D", "hdnreason", "Test done"))
-    End Sub
+    Private Shared Function CancelBill(serial As String) As PageClient
+        Return OpenBill(serial).Post("btnadvsav", Vals("hdnedit", "D", "hdnreason", "Entered twice"))
+    End Function
 
     ''' <summary>Saves a bill of 300 paid 100 from the second advance receipt, the first one's box left empty.</summary>
     Private Shared Function SaveWithAdvance() As PageClient
@@ -232,7 +232,7 @@ Public Class PageJobTests
     <Fact>
     Public Sub CancelsASavedBill()
         Dim serial = NewBill("000007", "P001", "1", "300").Post("btnadvsav", Vals("hdnedit", "S")).Value("hidrpcslno")
-        Assert.Contains("Data deleted successfully", OpenBill(serial).Post("btnadvsav", Vals("hdnedit", "D", "hdnreason", "Entered twice")).Messages())
+        Assert.Contains("Data deleted successfully", CancelBill(serial).Messages())
         Assert.Equal("Cancelled", OpenBill(serial).Text("lblcancel"))
         Assert.Contains("Cannot edit, Bill already cancelled", OpenBill(serial).Post("btnadvsav", Vals("hdnedit", "D")).Messages())
     End Sub
