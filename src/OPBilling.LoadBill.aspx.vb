@@ -26,10 +26,10 @@ Partial Class OP_OPBilling
         Dim appstatus As String
         dtrpardet = New DataTable
         Dim AryRegRefNo As New ArrayList
-        Dim balamoy As Double
+        Dim balanceAmount As Double
         Dim Excesstotal As Double
         Dim tempamount As Double
-        Dim cntxt As Decimal
+        Dim refundAmount As Decimal
         Dim dtRegDate As Date = Nothing
 
         Try
@@ -207,18 +207,18 @@ Partial Class OP_OPBilling
                 hidOrgAdvance.Value = Val(hidadvance.Value)
                 ' The balance is patient payable minus cheque and credit, with empty boxes
                 ' counting as 0. For example, 500 - (100 + 0) = 400.
-                balamoy = Convert.ToDouble(IIf(Not txtpatpayPOP.Value = "", txtpatpayPOP.Value, "0")) - (Convert.ToDouble(IIf(Not txtcheqPOP.Value = "", txtcheqPOP.Value, "0")) + Convert.ToDouble(IIf(Not txtcreditPOP.Value = "", txtcreditPOP.Value, "0")))
+                balanceAmount = Convert.ToDouble(IIf(Not txtpatpayPOP.Value = "", txtpatpayPOP.Value, "0")) - (Convert.ToDouble(IIf(Not txtcheqPOP.Value = "", txtcheqPOP.Value, "0")) + Convert.ToDouble(IIf(Not txtcreditPOP.Value = "", txtcreditPOP.Value, "0")))
                 Excesstotal = 0
                 ' If the balance covers the tendered cash, all of the cash is settled and the
                 ' excess is what is still owed. Otherwise settlement is capped at the balance and
                 ' the excess is the change due. For example, pay 500, cheque 0, credit 0 and cash
                 ' 500 gives settle 500 and excess 0.
-                If (balamoy >= Convert.ToDouble(IIf(Not txtcashPOP.Value = "", txtcashPOP.Value, "0"))) Then
+                If (balanceAmount >= Convert.ToDouble(IIf(Not txtcashPOP.Value = "", txtcashPOP.Value, "0"))) Then
                     txtcashsettle.Value = FormatNumber(Convert.ToDouble(IIf(Not txtcashPOP.Value = "", txtcashPOP.Value, "0")), CInt(decimalCount), , , TriState.False)
-                    Excesstotal = balamoy - Convert.ToDouble(IIf(Not txtcashPOP.Value = "", txtcashPOP.Value, "0"))
+                    Excesstotal = balanceAmount - Convert.ToDouble(IIf(Not txtcashPOP.Value = "", txtcashPOP.Value, "0"))
                 Else
-                    txtcashsettle.Value = FormatNumber(balamoy, CInt(decimalCount), , , TriState.False)
-                    Excesstotal = Convert.ToDouble(IIf(Not txtcashPOP.Value = "", txtcashPOP.Value, "0")) - balamoy
+                    txtcashsettle.Value = FormatNumber(balanceAmount, CInt(decimalCount), , , TriState.False)
+                    Excesstotal = Convert.ToDouble(IIf(Not txtcashPOP.Value = "", txtcashPOP.Value, "0")) - balanceAmount
 
                 End If
 
@@ -239,9 +239,9 @@ Partial Class OP_OPBilling
 
                 ' Any positive refund disables delete, add and row edit controls on the client.
                 ' The selectors must match the rendered control IDs.
-                cntxt = OpbillBLL.GetAmountBillRefund(rpcslno)
-                If cntxt > 0 Then
-                    lblcancel.Text = "Refunded Amount " + FormatNumber(cntxt, CInt(decimalCount), , , TriState.False)
+                refundAmount = OpbillBLL.GetAmountBillRefund(rpcslno)
+                If refundAmount > 0 Then
+                    lblcancel.Text = "Refunded Amount " + FormatNumber(refundAmount, CInt(decimalCount), , , TriState.False)
                     lblcancel.Visible = True
                     _genFun.RunScript(Me, "$('#btndelete,#RptProcedReq_imgAdd,#RptProcedReq_ImageButton4,input[id*=ImageButton1],input[id*=imgDelete]').attr('disabled','disabled')", True)
                 End If

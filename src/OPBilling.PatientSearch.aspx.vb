@@ -23,7 +23,7 @@ Partial Public Class OP_OPBilling
         Dim dt As New DataTable
         Dim dtNA As New DataTable
         Dim strSQL As New System.Text.StringBuilder
-        Dim oStringFunction As New GenFunction
+        Dim objGenFun As New GenFunction
 
         Try
             Dim LandingStatus As Integer
@@ -71,7 +71,7 @@ Partial Public Class OP_OPBilling
                 hidVisit.Value = ""
                 ' Insurance may have been disabled for the previous patient, so it is enabled
                 ' again before loading.
-                oStringFunction.RunScript(Me, "$('#chkInsured').removeAttr('disabled'); ", True)
+                objGenFun.RunScript(Me, "$('#chkInsured').removeAttr('disabled'); ", True)
                 ' hidFromMethod "D" keeps the doctor already chosen. It is reset to empty further
                 ' down in the non-op path, so it affects only one lookup.
                 If hidFromMethod.Value <> "D" Then
@@ -160,10 +160,10 @@ Partial Public Class OP_OPBilling
                     hidTotalTaxCredit.Value = FormatNumber("0", Convert.ToInt32(decimalCount), TriState.UseDefault, TriState.UseDefault, TriState.False)
                     ' InitTaxSettings runs in the browser after the hidden tax totals have been
                     ' zeroed.
-                    oStringFunction.RunScript(Me, "InitTaxSettings(); ", True)
+                    objGenFun.RunScript(Me, "InitTaxSettings(); ", True)
 
                 End If
-                oStringFunction.RunScript(Me, "$('.enable').removeAttr('disabled'); ", True)
+                objGenFun.RunScript(Me, "$('.enable').removeAttr('disabled'); ", True)
 
                 Dim PatientID As String = ""
 
@@ -177,9 +177,9 @@ Partial Public Class OP_OPBilling
 
                 If String.IsNullOrEmpty(txtPatientID.Value) Then
 
-                    oStringFunction.RunScript(Me, "ShowError('Warning() ','Enter patient no .');", False)
+                    objGenFun.RunScript(Me, "ShowError('Warning() ','Enter patient no .');", False)
                     txtPatientID.Focus()
-                    oStringFunction.RunScript(Me, "$('#divLoading').css('display', 'none');", True)
+                    objGenFun.RunScript(Me, "$('#divLoading').css('display', 'none');", True)
                     Exit Sub
                 End If
                 If hdfrom.Value <> "op" Then
@@ -189,9 +189,9 @@ Partial Public Class OP_OPBilling
                     DeadPatientCount = _registrationBLL.CheckDeathOfPatient(txtPatientID.Value, 0)
 
                     If DeadPatientCount <> "0" Then
-                        oStringFunction.RunScript(Me, "ShowError('Warning','Patient already declared dead.');", False)
+                        objGenFun.RunScript(Me, "ShowError('Warning','Patient already declared dead.');", False)
                         txtPatientID.Focus()
-                        oStringFunction.RunScript(Me, "$('#divLoading').css('display', 'none');", True)
+                        objGenFun.RunScript(Me, "$('#divLoading').css('display', 'none');", True)
                         Exit Sub
                     End If
 
@@ -208,12 +208,12 @@ Partial Public Class OP_OPBilling
 
                         ' The message is placed inside a single-quoted script literal, so it must
                         ' be encoded. An apostrophe in it would otherwise break the script.
-                        oStringFunction.RunScript(Me, "ShowError('Warning','" & HttpUtility.JavaScriptStringEncode(blkmsg) & "');", False)
+                        objGenFun.RunScript(Me, "ShowError('Warning','" & HttpUtility.JavaScriptStringEncode(blkmsg) & "');", False)
                         If blkstop = "Y" Then
 
-                            oStringFunction.RunScript(Me, "ShowError('Warning','Patient blocked. " & HttpUtility.JavaScriptStringEncode(blkmsg) & "');", False)
+                            objGenFun.RunScript(Me, "ShowError('Warning','Patient blocked. " & HttpUtility.JavaScriptStringEncode(blkmsg) & "');", False)
                             txtPatientID.Focus()
-                            oStringFunction.RunScript(Me, "$('#divLoading').css('display', 'none');", True)
+                            objGenFun.RunScript(Me, "$('#divLoading').css('display', 'none');", True)
                             Exit Sub
                         End If
 
@@ -235,9 +235,9 @@ Partial Public Class OP_OPBilling
                     hidCustCode.Value = dtNA.Rows(0).Item("cu_code").ToString
                     hidPtId.Value = txtPatientID.Value.Trim
                 Else
-                    oStringFunction.RunScript(Me, "ShowError('Warning','No such patient');", False)
+                    objGenFun.RunScript(Me, "ShowError('Warning','No such patient');", False)
                     txtPatientID.Focus()
-                    oStringFunction.RunScript(Me, "$('#divLoading').css('display', 'none');", True)
+                    objGenFun.RunScript(Me, "$('#divLoading').css('display', 'none');", True)
                     Exit Sub
                 End If
 
@@ -259,7 +259,7 @@ Partial Public Class OP_OPBilling
                     If dtdate.Rows.Count > 0 Then
                         ' The bill date is the working date from opd_wdate. The server clock is
                         ' used only when no row comes back.
-                        lblBillDate.InnerText = oStringFunction.GetDateString(CDate(dtdate.Rows(0)("opd_wdate")), "dd/MM/yyyy")
+                        lblBillDate.InnerText = objGenFun.GetDateString(CDate(dtdate.Rows(0)("opd_wdate")), "dd/MM/yyyy")
                     Else
                         lblBillDate.InnerText = System.DateTime.Now.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
                     End If
@@ -310,7 +310,7 @@ Partial Public Class OP_OPBilling
                         GetTaxSettingsForDoctor(HidDocCode.Value)
                         ' This must run after GetTaxSettingsForDoctor, which fills the hidden
                         ' default-tax fields it sends to the page.
-                        oStringFunction.RunScript(Me, "InsertTaxDetails('" & HttpUtility.JavaScriptStringEncode(hidDefTaxDesc.Value) & "', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxCode.Value) & "', '', '', '', '', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxPerc.Value) & "', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxSplitPerc.Value) & "');", True)
+                        objGenFun.RunScript(Me, "InsertTaxDetails('" & HttpUtility.JavaScriptStringEncode(hidDefTaxDesc.Value) & "', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxCode.Value) & "', '', '', '', '', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxPerc.Value) & "', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxSplitPerc.Value) & "');", True)
                     End If
 
                     ' Cleared so the next lookup starts again from the patient's own defaults.
@@ -325,11 +325,11 @@ Partial Public Class OP_OPBilling
                     ' disables Save and stops here, so the visit-status warnings, due-amount alert
                     ' and co-pay panels are skipped.
                     If ddlBill.SelectedValue = "O" Then
-                        Dim OUTLSTSTAS As String = New RegistrationBLL().CheckPatientAdmittedStatus(PatientID)
+                        Dim AdmittedStatus As String = New RegistrationBLL().CheckPatientAdmittedStatus(PatientID)
 
-                        If OUTLSTSTAS <> "N" Then
+                        If AdmittedStatus <> "N" Then
                             btSave.Enabled = False
-                            oStringFunction.RunScript(Me, "ShowError('Warning','Patient admitted');", False)
+                            objGenFun.RunScript(Me, "ShowError('Warning','Patient admitted');", False)
 
                             If txtDoctor.Value.Trim = "" Then
                                 txtDoctor.Focus()
@@ -338,7 +338,7 @@ Partial Public Class OP_OPBilling
                                     CType(.FindControl("TxtProcedurelist"), HtmlInputText).Focus()
                                 End With
                             End If
-                            oStringFunction.RunScript(Me, "$('#divLoading').css('display', 'none');", True)
+                            objGenFun.RunScript(Me, "$('#divLoading').css('display', 'none');", True)
                             Exit Sub
                         End If
                         btSave.Enabled = True
@@ -356,12 +356,12 @@ Partial Public Class OP_OPBilling
                 LandingStatus = OnPatientNumberEntry()
 
                 If LandingStatus = 3 Then
-                    oStringFunction.RunScript(Me, "ShowError('Warning','No visit for the doctor " & HttpUtility.JavaScriptStringEncode(txtDoctor.Value) & "');", False)
+                    objGenFun.RunScript(Me, "ShowError('Warning','No visit for the doctor " & HttpUtility.JavaScriptStringEncode(txtDoctor.Value) & "');", False)
 
                 ElseIf LandingStatus = 4 Then
-                    oStringFunction.RunScript(Me, "ShowError('Warning','Already billed for the doctor " & HttpUtility.JavaScriptStringEncode(txtDoctor.Value) & "');", False)
+                    objGenFun.RunScript(Me, "ShowError('Warning','Already billed for the doctor " & HttpUtility.JavaScriptStringEncode(txtDoctor.Value) & "');", False)
                 ElseIf LandingStatus = 5 Then
-                    oStringFunction.RunScript(Me, "ShowError('Warning','OP final bill prepared/Started preparation against doctor " & HttpUtility.JavaScriptStringEncode(txtDoctor.Value) & "');", False)
+                    objGenFun.RunScript(Me, "ShowError('Warning','OP final bill prepared/Started preparation against doctor " & HttpUtility.JavaScriptStringEncode(txtDoctor.Value) & "');", False)
 
                 End If
 
@@ -379,7 +379,7 @@ Partial Public Class OP_OPBilling
 
                     balamt = _SrvMethods.GetDueAmount(PatientID, Session("HoCode").ToString())
                     If balamt > 0 Then
-                        oStringFunction.RunScript(Me, "$('#divconfirmation').text('This patient already having a due amount of " & HttpUtility.JavaScriptStringEncode(_SrvMethods.GetCurrencyNotation()) & " " & HttpUtility.JavaScriptStringEncode(balamt.ToString()) & "');" & "ShowDueAmount();", False)
+                        objGenFun.RunScript(Me, "$('#divconfirmation').text('This patient already having a due amount of " & HttpUtility.JavaScriptStringEncode(_SrvMethods.GetCurrencyNotation()) & " " & HttpUtility.JavaScriptStringEncode(balamt.ToString()) & "');" & "ShowDueAmount();", False)
                     Else
                         If txtDoctor.Value.Trim = "" Then
                             txtDoctor.Focus()
@@ -416,26 +416,26 @@ Partial Public Class OP_OPBilling
                     End If
 
                     If deductstatus = "N" Then
-                        oStringFunction.RunScript(Me, "$('#DivCopayNet').show(); $('#DivCopayGross').hide();$('#DivDiscountAftCopay').hide();", True)
+                        objGenFun.RunScript(Me, "$('#DivCopayNet').show(); $('#DivCopayGross').hide();$('#DivDiscountAftCopay').hide();", True)
                     ElseIf deductstatus = "G" Then
-                        oStringFunction.RunScript(Me, "$('#DivCopayGross').show(); $('#DivCopayNet').hide();$('#DivDiscountAftCopay').hide();", True)
+                        objGenFun.RunScript(Me, "$('#DivCopayGross').show(); $('#DivCopayNet').hide();$('#DivDiscountAftCopay').hide();", True)
                     ElseIf deductstatus = "D" Then
-                        oStringFunction.RunScript(Me, "$('#DivDiscountAftCopay').show(); $('#DivCopayNet').hide();$('#DivCopayGross').hide();", True)
+                        objGenFun.RunScript(Me, "$('#DivDiscountAftCopay').show(); $('#DivCopayNet').hide();$('#DivCopayGross').hide();", True)
                     End If
 
 
                 End If
                 editenable()
-                oStringFunction.RunScript(Me, "$('#divLoading').css('display', 'none');", True)
+                objGenFun.RunScript(Me, "$('#divLoading').css('display', 'none');", True)
                 ' This runs last so the client tax row uses whatever default tax ended up in the
                 ' hidden fields.
-                oStringFunction.RunScript(Me, "InsertTaxDetails('" & HttpUtility.JavaScriptStringEncode(hidDefTaxDesc.Value) & "', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxCode.Value) & "', '', '', '', '', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxPerc.Value) & "', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxSplitPerc.Value) & "');", True)
+                objGenFun.RunScript(Me, "InsertTaxDetails('" & HttpUtility.JavaScriptStringEncode(hidDefTaxDesc.Value) & "', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxCode.Value) & "', '', '', '', '', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxPerc.Value) & "', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxSplitPerc.Value) & "');", True)
 
             Catch ex As Exception
                 ' Errors are only logged and the overlay is hidden. The page shows no error
                 ' message.
-                oStringFunction.RunScript(Me, "$('#divLoading').css('display', 'none');", True)
-                oStringFunction.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod.Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+                objGenFun.RunScript(Me, "$('#divLoading').css('display', 'none');", True)
+                objGenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod.Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
             End Try
         Finally
         End Try

@@ -28,7 +28,7 @@ Partial Class OP_OPBilling
             Dim insdiscperg As Double
             Dim chk As CheckBox
             Dim formodify As String
-            Dim Tax As String
+            Dim insuredFlag As String
             Dim lastUpdHtmlRow As HtmlTableRow
             Dim _genFun As New GenFunction
 
@@ -96,54 +96,54 @@ Partial Class OP_OPBilling
             Select Case e.CommandName
                 Case "AddRow"
 
-                    Dim ifoccontrol As Control = Me.RptProcedReq.Controls(Me.RptProcedReq.Controls.Count - 1).Controls(0)
+                    Dim entryRow As Control = Me.RptProcedReq.Controls(Me.RptProcedReq.Controls.Count - 1).Controls(0)
 
-                    If CType(ifoccontrol.FindControl("TxtProcedurelist"), HtmlInputText).Value.Trim = "" Or CType(ifoccontrol.FindControl("hidFootprocedureCode"), HtmlInputHidden).Value = "" Then
+                    If CType(entryRow.FindControl("TxtProcedurelist"), HtmlInputText).Value.Trim = "" Or CType(entryRow.FindControl("hidFootprocedureCode"), HtmlInputHidden).Value = "" Then
                         _genFun.RunScript(Me, "ShowError('Warning','Procedure Name cannot be blank');", False)
-                        CType(ifoccontrol.FindControl("TxtProcedurelist"), HtmlInputText).Focus()
-                        If CType(ifoccontrol.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
+                        CType(entryRow.FindControl("TxtProcedurelist"), HtmlInputText).Focus()
+                        If CType(entryRow.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
                             _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').removeAttr('disabled');", True)
                         Else
                             _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').attr('disabled','disabled');", True)
                         End If
                         Exit Sub
-                    ElseIf CType(ifoccontrol.FindControl("txtproDoctor"), HtmlInputText).Value.Trim = "" Or CType(ifoccontrol.FindControl("hidFootDoCode"), HtmlInputHidden).Value = "" Then
+                    ElseIf CType(entryRow.FindControl("txtproDoctor"), HtmlInputText).Value.Trim = "" Or CType(entryRow.FindControl("hidFootDoCode"), HtmlInputHidden).Value = "" Then
                         _genFun.RunScript(Me, "ShowError('Warning','Doctor Name cannot be blank');", False)
-                        CType(ifoccontrol.FindControl("txtproDoctor"), HtmlInputText).Focus()
-                        If CType(ifoccontrol.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
+                        CType(entryRow.FindControl("txtproDoctor"), HtmlInputText).Focus()
+                        If CType(entryRow.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
                             _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').removeAttr('disabled');", True)
                         Else
                             _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').attr('disabled','disabled');", True)
                         End If
                         Exit Sub
-                    ElseIf CType(ifoccontrol.FindControl("txtUnits"), HtmlInputText).Value = "" Then
+                    ElseIf CType(entryRow.FindControl("txtUnits"), HtmlInputText).Value = "" Then
                         _genFun.RunScript(Me, "ShowError('Warning','Pickup unit cannot be blank');", False)
-                        CType(ifoccontrol.FindControl("txtUnits"), HtmlInputText).Focus()
-                        If CType(ifoccontrol.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
+                        CType(entryRow.FindControl("txtUnits"), HtmlInputText).Focus()
+                        If CType(entryRow.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
                             _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').removeAttr('disabled');", True)
                         Else
                             _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').attr('disabled','disabled');", True)
                         End If
                         Exit Sub
-                    ElseIf CType(ifoccontrol.FindControl("txtUnits"), HtmlInputText).Value = 0 Then
+                    ElseIf CType(entryRow.FindControl("txtUnits"), HtmlInputText).Value = 0 Then
                         _genFun.RunScript(Me, "ShowError('Warning','Pickup unit cannot be zero');", False)
-                        CType(ifoccontrol.FindControl("txtUnits"), HtmlInputText).Focus()
-                        If CType(ifoccontrol.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
+                        CType(entryRow.FindControl("txtUnits"), HtmlInputText).Focus()
+                        If CType(entryRow.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
                             _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').removeAttr('disabled');", True)
                         Else
                             _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').attr('disabled','disabled');", True)
                         End If
                         Exit Sub
-                    ElseIf String.IsNullOrEmpty(CType(ifoccontrol.FindControl("txtRate"), HtmlInputText).Value) Then
-                        CType(ifoccontrol.FindControl("txtRate"), HtmlInputText).Value = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
+                    ElseIf String.IsNullOrEmpty(CType(entryRow.FindControl("txtRate"), HtmlInputText).Value) Then
+                        CType(entryRow.FindControl("txtRate"), HtmlInputText).Value = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
                     End If
 
 
-                    If FormatNumber(Convert.ToDecimal(CType(ifoccontrol.FindControl("txtRate"), HtmlInputText).Value), Convert.ToInt32(decimalCount)) <= 0 Then
-                        If CType(ifoccontrol.FindControl("hidFootprocedureAllowZeroRate"), HtmlInputHidden).Value = "N" Then
+                    If FormatNumber(Convert.ToDecimal(CType(entryRow.FindControl("txtRate"), HtmlInputText).Value), Convert.ToInt32(decimalCount)) <= 0 Then
+                        If CType(entryRow.FindControl("hidFootprocedureAllowZeroRate"), HtmlInputHidden).Value = "N" Then
                             _genFun.RunScript(Me, "ShowError('Warning','Rate cannot be zero');", False)
-                            CType(ifoccontrol.FindControl("txtRate"), HtmlInputText).Focus()
-                            If CType(ifoccontrol.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
+                            CType(entryRow.FindControl("txtRate"), HtmlInputText).Focus()
+                            If CType(entryRow.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
                                 _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').removeAttr('disabled');", True)
                             Else
                                 _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').attr('disabled','disabled');", True)
@@ -152,24 +152,24 @@ Partial Class OP_OPBilling
                         End If
                     End If
 
-                    If (CType(ifoccontrol.FindControl("txtDiscAuthority"), HtmlInputText).Value <> "" Or
-                        CType(ifoccontrol.FindControl("txtDiscountCategory"), HtmlInputText).Value <> "") And Convert.ToDouble(Val(CType(ifoccontrol.FindControl("txtDiscAmount"), HtmlInputText).Value)) = 0 Then
+                    If (CType(entryRow.FindControl("txtDiscAuthority"), HtmlInputText).Value <> "" Or
+                        CType(entryRow.FindControl("txtDiscountCategory"), HtmlInputText).Value <> "") And Convert.ToDouble(Val(CType(entryRow.FindControl("txtDiscAmount"), HtmlInputText).Value)) = 0 Then
                         _genFun.RunScript(Me, "ShowError('Warning','Enter discount amount');", False)
-                        CType(ifoccontrol.FindControl("txtDiscAmount"), HtmlInputText).Focus()
-                        If CType(ifoccontrol.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
+                        CType(entryRow.FindControl("txtDiscAmount"), HtmlInputText).Focus()
+                        If CType(entryRow.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
                             _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').removeAttr('disabled');", True)
                         Else
                             _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').attr('disabled','disabled');", True)
                         End If
                         Exit Sub
-                    ElseIf Convert.ToDecimal(IIf(CType(ifoccontrol.FindControl("txtDiscPercentage"), HtmlInputText).Value <> "", CType(ifoccontrol.FindControl("txtDiscPercentage"), HtmlInputText).Value, 0)) = 0 Or Convert.ToDecimal(IIf(CType(ifoccontrol.FindControl("txtDiscAmount"), HtmlInputText).Value <> "", CType(ifoccontrol.FindControl("txtDiscAmount"), HtmlInputText).Value, 0)) = 0 Then
+                    ElseIf Convert.ToDecimal(IIf(CType(entryRow.FindControl("txtDiscPercentage"), HtmlInputText).Value <> "", CType(entryRow.FindControl("txtDiscPercentage"), HtmlInputText).Value, 0)) = 0 Or Convert.ToDecimal(IIf(CType(entryRow.FindControl("txtDiscAmount"), HtmlInputText).Value <> "", CType(entryRow.FindControl("txtDiscAmount"), HtmlInputText).Value, 0)) = 0 Then
 
                     Else
                         EditDelRights()
                         If hfDiscountEditable.Value = "Y" Then
                             Dim obj As New Cylaza.Mediware.CAS.Domain.OPBillBLL
                             Dim DtDiscount As New DataTable
-                            Dim discperct As Decimal = Convert.ToDecimal(IIf(CType(ifoccontrol.FindControl("txtDiscPercentage"), HtmlInputText).Value <> "", CType(ifoccontrol.FindControl("txtDiscPercentage"), HtmlInputText).Value, 0))
+                            Dim discperct As Decimal = Convert.ToDecimal(IIf(CType(entryRow.FindControl("txtDiscPercentage"), HtmlInputText).Value <> "", CType(entryRow.FindControl("txtDiscPercentage"), HtmlInputText).Value, 0))
                             DtDiscount = obj.UserWiseDiscount(Session("UserCode"), Session("HoCode"))
                             If (DtDiscount.Rows.Count > 0) Then
                                 NonInsDiscpercg = IIf(IsDBNull(DtDiscount.Rows(0).Item("Noninsured")), 0,
@@ -178,11 +178,11 @@ Partial Class OP_OPBilling
                                   DtDiscount.Rows(0).Item("Insured"))
                             End If
 
-                            If CType(ifoccontrol.FindControl("chkInsured"), CheckBox).Checked = True Then
+                            If CType(entryRow.FindControl("chkInsured"), CheckBox).Checked = True Then
                                 If Convert.ToDouble(discperct) > insdiscperg Then
                                     _genFun.RunScript(Me, "ShowError('Warning','User does not have right to give discount for insured items more than " + insdiscperg.ToString + " % .');", False)
-                                    CType(ifoccontrol.FindControl("txtDiscPercentage"), HtmlInputText).Focus()
-                                    If CType(ifoccontrol.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
+                                    CType(entryRow.FindControl("txtDiscPercentage"), HtmlInputText).Focus()
+                                    If CType(entryRow.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
                                         _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').removeAttr('disabled');", True)
                                     Else
                                         _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').attr('disabled','disabled');", True)
@@ -192,8 +192,8 @@ Partial Class OP_OPBilling
                             Else
                                 If Convert.ToDouble(discperct) > NonInsDiscpercg Then
                                     _genFun.RunScript(Me, "ShowError('Warning','User does not have right to give discount for noninsured items more than " + NonInsDiscpercg.ToString + " % .');", False)
-                                    CType(ifoccontrol.FindControl("txtDiscPercentage"), HtmlInputText).Focus()
-                                    If CType(ifoccontrol.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
+                                    CType(entryRow.FindControl("txtDiscPercentage"), HtmlInputText).Focus()
+                                    If CType(entryRow.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
                                         _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').removeAttr('disabled');", True)
                                     Else
                                         _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').attr('disabled','disabled');", True)
@@ -205,23 +205,23 @@ Partial Class OP_OPBilling
                         End If
 
 
-                        If CType(ifoccontrol.FindControl("txtDiscAuthority"), HtmlInputText).Value = "" Then
+                        If CType(entryRow.FindControl("txtDiscAuthority"), HtmlInputText).Value = "" Then
                             _genFun.RunScript(Me, "ShowError('Warning','Please select Discount Authority');", False)
-                            CType(ifoccontrol.FindControl("txtDiscAuthority"), HtmlInputText).Attributes.Add("class", "Mandatory")
-                            CType(ifoccontrol.FindControl("txtDiscountCategory"), HtmlInputText).Attributes.Add("class", "Mandatory")
-                            CType(ifoccontrol.FindControl("txtDiscAuthority"), HtmlInputText).Focus()
-                            If CType(ifoccontrol.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
+                            CType(entryRow.FindControl("txtDiscAuthority"), HtmlInputText).Attributes.Add("class", "Mandatory")
+                            CType(entryRow.FindControl("txtDiscountCategory"), HtmlInputText).Attributes.Add("class", "Mandatory")
+                            CType(entryRow.FindControl("txtDiscAuthority"), HtmlInputText).Focus()
+                            If CType(entryRow.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
                                 _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').removeAttr('disabled');", True)
                             Else
                                 _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').attr('disabled','disabled');", True)
                             End If
                             Exit Sub
-                        ElseIf CType(ifoccontrol.FindControl("txtDiscountCategory"), HtmlInputText).Value = "" Then
+                        ElseIf CType(entryRow.FindControl("txtDiscountCategory"), HtmlInputText).Value = "" Then
                             _genFun.RunScript(Me, "ShowError('Warning','Please select Discount Category');", False)
-                            CType(ifoccontrol.FindControl("txtDiscAuthority"), HtmlInputText).Attributes.Add("class", "Mandatory")
-                            CType(ifoccontrol.FindControl("txtDiscountCategory"), HtmlInputText).Attributes.Add("class", "Mandatory")
-                            CType(ifoccontrol.FindControl("txtDiscountCategory"), HtmlInputText).Focus()
-                            If CType(ifoccontrol.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
+                            CType(entryRow.FindControl("txtDiscAuthority"), HtmlInputText).Attributes.Add("class", "Mandatory")
+                            CType(entryRow.FindControl("txtDiscountCategory"), HtmlInputText).Attributes.Add("class", "Mandatory")
+                            CType(entryRow.FindControl("txtDiscountCategory"), HtmlInputText).Focus()
+                            If CType(entryRow.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
                                 _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').removeAttr('disabled');", True)
                             Else
                                 _genFun.RunScript(Me, "$('#RptProcedReq_txtRate').attr('disabled','disabled');", True)
@@ -231,7 +231,7 @@ Partial Class OP_OPBilling
 
 
                     End If
-                    ifoccontrol = Nothing
+                    entryRow = Nothing
 
                     Dim RptProcedReqitem As Repeater = Me.RptProcedReq
                     '*******validation and insert header
@@ -366,12 +366,12 @@ Partial Class OP_OPBilling
 
 
                     If (CType(rpc.FindControl("chkInsured"), CheckBox)).Checked = True Then
-                        Tax = "Y"
+                        insuredFlag = "Y"
                     Else
-                        Tax = "N"
+                        insuredFlag = "N"
                     End If
 
-                    newRow("Insured") = Tax.ToString
+                    newRow("Insured") = insuredFlag
                     newRow("DiscountCategory") = CType(rpc.FindControl("txtDiscountCategory"), HtmlInputText).Value
                     newRow("DiscountCategoryCode") = CType(rpc.FindControl("hidFootDiscountCategoryCode"), HtmlInputHidden).Value
                     newRow("RPC_CODE") = CType(rpc.FindControl("hifFootRpcCode"), HtmlInputHidden).Value
@@ -419,15 +419,15 @@ Partial Class OP_OPBilling
                             End If
                         Next
 
-                        Dim header As Control = Me.RptProcedReq.Controls(Me.RptProcedReq.Controls.Count - 1).Controls(0)
-                        CType(header.FindControl("TxtProcedurelist"), HtmlInputText).Focus()
+                        Dim footer As Control = Me.RptProcedReq.Controls(Me.RptProcedReq.Controls.Count - 1).Controls(0)
+                        CType(footer.FindControl("TxtProcedurelist"), HtmlInputText).Focus()
                         If hdnedit.Value = "E" And ddlBill.SelectedItem.Value = "O" And hdfrom.Value = "op" Then
-                            CType(header.FindControl("TxtProcedurelist"), HtmlInputText).Disabled = True
-                            CType(header.FindControl("txtAlias"), HtmlInputText).Disabled = True
-                            CType(header.FindControl("txtUnits"), HtmlInputText).Disabled = True
-                            CType(header.FindControl("txtproDoctor"), HtmlInputText).Disabled = True
+                            CType(footer.FindControl("TxtProcedurelist"), HtmlInputText).Disabled = True
+                            CType(footer.FindControl("txtAlias"), HtmlInputText).Disabled = True
+                            CType(footer.FindControl("txtUnits"), HtmlInputText).Disabled = True
+                            CType(footer.FindControl("txtproDoctor"), HtmlInputText).Disabled = True
                         End If
-                        header = Nothing
+                        footer = Nothing
                     Else
                         _genFun.RunScript(Me, "ShowError('Warning','Cannot Add new item Because Its Already Billed');", False)
                     End If
@@ -557,13 +557,13 @@ Partial Class OP_OPBilling
                         End If
 
                     Next
-                    Dim tmpuprcode As Control = Me.RptProcedReq.Controls(Me.RptProcedReq.Controls.Count - 1).Controls(0)
+                    Dim footer As Control = Me.RptProcedReq.Controls(Me.RptProcedReq.Controls.Count - 1).Controls(0)
                     If hdnsccode.Value = "" Or (Request("Split") = "Y" And Request("from") = "op") Then
                         _genFun.RunScript(Me, "$('#RptProcedReq_chkInsured').attr('disabled', true);", True)
                     Else
                         _genFun.RunScript(Me, "$('#RptProcedReq_chkInsured').removeAttr('disabled');", True)
                     End If
-                    tmpuprcode = Nothing
+                    footer = Nothing
                     RptProcedReqitem = Nothing
                 Case "DeleteRow"
                     Dim RptProcedReqitem As Repeater = Me.RptProcedReq
@@ -687,16 +687,16 @@ Partial Class OP_OPBilling
                     RptProcedReq.DataSource = _DtData
                     RptProcedReq.DataBind()
 
-                    Dim rpcheader As Control = Me.RptProcedReq.Controls(Me.RptProcedReq.Controls.Count - 1).Controls(0)
-                    CType(rpcheader.FindControl("txtproDoctor"), HtmlInputText).Value = txtDoctor.Value
-                    CType(rpcheader.FindControl("hidFootDoCode"), HtmlInputHidden).Value = HidDocCode.Value
+                    Dim footer As Control = Me.RptProcedReq.Controls(Me.RptProcedReq.Controls.Count - 1).Controls(0)
+                    CType(footer.FindControl("txtproDoctor"), HtmlInputText).Value = txtDoctor.Value
+                    CType(footer.FindControl("hidFootDoCode"), HtmlInputHidden).Value = HidDocCode.Value
 
                     If hdnsccode.Value = "" Then
                         _genFun.RunScript(Me, "$('#RptProcedReq_chkInsured').attr('disabled', true);", True)
                     Else
                         _genFun.RunScript(Me, "$('#RptProcedReq_chkInsured').removeAttr('disabled');", True)
                     End If
-                    rpcheader = Nothing
+                    footer = Nothing
                     _genFun.RunScript(Me, "InsertTaxDetails('" & HttpUtility.JavaScriptStringEncode(hidDefTaxDesc.Value) & "', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxCode.Value) & "', '', '', '', '', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxPerc.Value) & "', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxSplitPerc.Value) & "');", True)
                     Me.RptProcedReq.Controls(Me.RptProcedReq.Controls.Count - 1).Controls(0).FindControl("TxtProcedurelist").Focus()
 
@@ -739,15 +739,15 @@ Partial Class OP_OPBilling
                     CType(procod.FindControl("hidFootprocedureAllowZeroRate"), HtmlInputHidden).Value = "N"
                     _genFun.RunScript(Me, "InsertTaxDetails('" & HttpUtility.JavaScriptStringEncode(hidDefTaxDesc.Value) & "', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxCode.Value) & "', '', '', '', '', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxPerc.Value) & "', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxSplitPerc.Value) & "');", True)
                     procod = Nothing
-                    Dim tmpuprcode As Control = Me.RptProcedReq.Controls(Me.RptProcedReq.Controls.Count - 1).Controls(0)
-                    CType(tmpuprcode.FindControl("txtproDoctor"), HtmlInputText).Value = txtDoctor.Value
-                    CType(tmpuprcode.FindControl("hidFootDoCode"), HtmlInputHidden).Value = HidDocCode.Value
+                    Dim footer As Control = Me.RptProcedReq.Controls(Me.RptProcedReq.Controls.Count - 1).Controls(0)
+                    CType(footer.FindControl("txtproDoctor"), HtmlInputText).Value = txtDoctor.Value
+                    CType(footer.FindControl("hidFootDoCode"), HtmlInputHidden).Value = HidDocCode.Value
                     If hdnsccode.Value = "" Then
                         _genFun.RunScript(Me, "$('#RptProcedReq_chkInsured').attr('disabled', true);", True)
                     Else
                         _genFun.RunScript(Me, "$('#RptProcedReq_chkInsured').removeAttr('disabled');", True)
                     End If
-                    tmpuprcode = Nothing
+                    footer = Nothing
                     _genFun.RunScript(Me, "InsertTaxDetails('" & HttpUtility.JavaScriptStringEncode(hidDefTaxDesc.Value) & "', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxCode.Value) & "', '', '', '', '', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxPerc.Value) & "', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxSplitPerc.Value) & "');", True)
             End Select
 

@@ -36,10 +36,10 @@ Partial Class OP_OPBilling
     ''' split percentage is 0.
     ''' </summary>
     Private Sub GetTaxSettingsForDoctor(ByVal _DoCode As String)
-        Dim _dotor As New DoctorBLL
+        Dim _doctor As New DoctorBLL
         Dim _dt_taxsett As New DataTable
 
-        _dt_taxsett = _dotor.GetTaxSettingsForDoctor(_DoCode, Session("HoCode"))
+        _dt_taxsett = _doctor.GetTaxSettingsForDoctor(_DoCode, Session("HoCode"))
         If Not IsNothing(_dt_taxsett) AndAlso _dt_taxsett.Rows.Count > 0 Then
             hidDefTaxCode.Value = IIf(IsDBNull(_dt_taxsett.Rows(0).Item("DOC_TAXCODE")) = True, "", _dt_taxsett.Rows(0).Item("DOC_TAXCODE"))
             hidDefTaxDesc.Value = IIf(IsDBNull(_dt_taxsett.Rows(0).Item("TXC_DESC")) = True, "", _dt_taxsett.Rows(0).Item("TXC_DESC"))
