@@ -32,7 +32,7 @@ Partial Public Class OP_OPBilling
         Dim bRes As Boolean = True
         ' The limit applies only when the bill type "O" is selected. For any other type this
         ' returns True.
-        If ddlBill.SelectedValue.ToString = "O" Then
+        If ddlBill.SelectedValue = "O" Then
             ' This local table shadows the _DtData field, so the procedure lines built in
             ' btAmount_ServerClick are not touched here.
             Dim _DtData As New DataTable

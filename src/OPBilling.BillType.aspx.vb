@@ -21,7 +21,7 @@ Partial Class OP_OPBilling
     Protected Sub ddlBill_SelectedIndexChanged(sender As Object, e As System.EventArgs)
         ' Session "BLCode" and "HoCode" must be set, since ToString on a missing session value
         ' throws.
-        lblBillNo.InnerText = OPBillBLL.GetRPNo(System.Web.HttpContext.Current.Session("BLCode").ToString(), ddlBill.SelectedValue.ToString(), Session("HoCode").ToString())
+        lblBillNo.InnerText = OPBillBLL.GetRPNo(System.Web.HttpContext.Current.Session("BLCode").ToString(), ddlBill.SelectedValue, Session("HoCode").ToString())
 
         ' _DtData must start without these columns, because adding a name that already exists
         ' throws DuplicateNameException.
@@ -118,7 +118,7 @@ Partial Class OP_OPBilling
 
         ' Both "C" and "M" clear and lock the customer. "R" unlocks it and marks it mandatory. Any
         ' other value leaves the customer fields as they are.
-        If ddlBill.SelectedValue.ToString = "C" Or ddlBill.SelectedValue.ToString = "M" Then
+        If ddlBill.SelectedValue = "C" Or ddlBill.SelectedValue = "M" Then
             txtCustomer.Value = "" : hidCustCode.Value = "" : lblinsurance.InnerText = ""
             txtCustomer.Disabled = True
             hdnsccode.Value = ""

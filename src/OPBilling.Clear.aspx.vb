@@ -103,7 +103,7 @@ Partial Public Class OP_OPBilling
             End If
             ' The next bill number depends on the branch, the bill type and the HoCode session
             ' value. If either session key is missing, ToString throws and the number is not set.
-            lblBillNo.InnerText = OPBillBLL.GetRPNo(System.Web.HttpContext.Current.Session("BLCode").ToString(), ddlBill.SelectedValue.ToString(), Session("HoCode").ToString())
+            lblBillNo.InnerText = OPBillBLL.GetRPNo(System.Web.HttpContext.Current.Session("BLCode").ToString(), ddlBill.SelectedValue, Session("HoCode").ToString())
             FillRepeater("")
             hdvisitslno.Value = ""
             hdnedit.Value = "S"

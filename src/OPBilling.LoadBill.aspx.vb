@@ -147,8 +147,8 @@ Partial Class OP_OPBilling
                     Else
                         appstatus = "N"
                     End If
-                    dtr("Insured") = appstatus.ToString()
-                    dtr("Status") = appstatus.ToString()
+                    dtr("Insured") = appstatus
+                    dtr("Status") = appstatus
                     dtr("ItemSlno") = dtr("Slno").ToString()
                     dtr("Show") = dtloadop.Rows(i)("Billitem").ToString()
 

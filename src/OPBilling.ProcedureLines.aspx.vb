@@ -135,7 +135,7 @@ Partial Class OP_OPBilling
                         End If
                         Exit Sub
                     ElseIf String.IsNullOrEmpty(CType(entryRow.FindControl("txtRate"), HtmlInputText).Value) Then
-                        CType(entryRow.FindControl("txtRate"), HtmlInputText).Value = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
+                        CType(entryRow.FindControl("txtRate"), HtmlInputText).Value = FormatNumber(0, Convert.ToInt32(decimalCount))
                     End If
 
 
@@ -153,7 +153,7 @@ Partial Class OP_OPBilling
                     End If
 
                     If (CType(entryRow.FindControl("txtDiscAuthority"), HtmlInputText).Value <> "" Or
-                        CType(entryRow.FindControl("txtDiscountCategory"), HtmlInputText).Value <> "") And Convert.ToDouble(Val(CType(entryRow.FindControl("txtDiscAmount"), HtmlInputText).Value)) = 0 Then
+                        CType(entryRow.FindControl("txtDiscountCategory"), HtmlInputText).Value <> "") And Val(CType(entryRow.FindControl("txtDiscAmount"), HtmlInputText).Value) = 0 Then
                         _genFun.RunScript(Me, "ShowError('Warning','Enter discount amount');", False)
                         CType(entryRow.FindControl("txtDiscAmount"), HtmlInputText).Focus()
                         If CType(entryRow.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
@@ -179,7 +179,7 @@ Partial Class OP_OPBilling
                             End If
 
                             If CType(entryRow.FindControl("chkInsured"), CheckBox).Checked = True Then
-                                If Convert.ToDouble(discperct) > insdiscperg Then
+                                If discperct > insdiscperg Then
                                     _genFun.RunScript(Me, "ShowError('Warning','User does not have right to give discount for insured items more than " + insdiscperg.ToString + " % .');", False)
                                     CType(entryRow.FindControl("txtDiscPercentage"), HtmlInputText).Focus()
                                     If CType(entryRow.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
@@ -190,7 +190,7 @@ Partial Class OP_OPBilling
                                     Exit Sub
                                 End If
                             Else
-                                If Convert.ToDouble(discperct) > NonInsDiscpercg Then
+                                If discperct > NonInsDiscpercg Then
                                     _genFun.RunScript(Me, "ShowError('Warning','User does not have right to give discount for noninsured items more than " + NonInsDiscpercg.ToString + " % .');", False)
                                     CType(entryRow.FindControl("txtDiscPercentage"), HtmlInputText).Focus()
                                     If CType(entryRow.FindControl("hidFootprorateedit"), HtmlInputHidden).Value = "Y" And hidRateedit.Value = "Y" Then
@@ -456,39 +456,39 @@ Partial Class OP_OPBilling
                             CType(procodctl.FindControl("txtproDoctor"), HtmlInputText).Value = CType(RptProcedReqitem.Items(SlNo).FindControl("lbldoctor"), Label).Text
                             CType(procodctl.FindControl("hidFootDoCode"), HtmlInputHidden).Value = CType(RptProcedReqitem.Items(SlNo).FindControl("hidProDoCode"), HtmlInputHidden).Value
                             If String.IsNullOrEmpty(CType(RptProcedReqitem.Items(SlNo).FindControl("lblunit"), Label).Text) Then
-                                CType(RptProcedReqitem.Items(SlNo).FindControl("lblunit"), Label).Text = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
+                                CType(RptProcedReqitem.Items(SlNo).FindControl("lblunit"), Label).Text = FormatNumber(0, Convert.ToInt32(decimalCount))
                             End If
                             CType(procodctl.FindControl("txtUnits"), HtmlInputText).Value = CType(RptProcedReqitem.Items(SlNo).FindControl("lblunit"), Label).Text
                             If String.IsNullOrEmpty(CType(RptProcedReqitem.Items(SlNo).FindControl("lblrate"), Label).Text) Then
-                                CType(RptProcedReqitem.Items(SlNo).FindControl("lblrate"), Label).Text = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
+                                CType(RptProcedReqitem.Items(SlNo).FindControl("lblrate"), Label).Text = FormatNumber(0, Convert.ToInt32(decimalCount))
                             End If
                             CType(procodctl.FindControl("txtRate"), HtmlInputText).Value = FormatNumber(CType(RptProcedReqitem.Items(SlNo).FindControl("lblrate"), Label).Text, Convert.ToInt32(decimalCount))
                             If String.IsNullOrEmpty(CType(RptProcedReqitem.Items(SlNo).FindControl("lbldicper"), Label).Text) Then
-                                CType(RptProcedReqitem.Items(SlNo).FindControl("lbldicper"), Label).Text = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
+                                CType(RptProcedReqitem.Items(SlNo).FindControl("lbldicper"), Label).Text = FormatNumber(0, Convert.ToInt32(decimalCount))
                             End If
                             CType(procodctl.FindControl("txtDiscPercentage"), HtmlInputText).Value = FormatNumber(CType(RptProcedReqitem.Items(SlNo).FindControl("lbldicper"), Label).Text, 2)
                             If String.IsNullOrEmpty(CType(RptProcedReqitem.Items(SlNo).FindControl("lbldisamt"), Label).Text) Then
-                                CType(RptProcedReqitem.Items(SlNo).FindControl("lbldisamt"), Label).Text = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
+                                CType(RptProcedReqitem.Items(SlNo).FindControl("lbldisamt"), Label).Text = FormatNumber(0, Convert.ToInt32(decimalCount))
                             End If
                             CType(procodctl.FindControl("txtDiscAmount"), HtmlInputText).Value = FormatNumber(CType(RptProcedReqitem.Items(SlNo).FindControl("lbldisamt"), Label).Text, Convert.ToInt32(decimalCount))
                             If String.IsNullOrEmpty(CType(RptProcedReqitem.Items(SlNo).FindControl("lblnetamt"), Label).Text) Then
-                                CType(RptProcedReqitem.Items(SlNo).FindControl("lblnetamt"), Label).Text = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
+                                CType(RptProcedReqitem.Items(SlNo).FindControl("lblnetamt"), Label).Text = FormatNumber(0, Convert.ToInt32(decimalCount))
                             End If
                             CType(procodctl.FindControl("txtNetAmount"), HtmlInputText).Value = FormatNumber(CType(RptProcedReqitem.Items(SlNo).FindControl("lblnetamt"), Label).Text, Convert.ToInt32(decimalCount))
                             If String.IsNullOrEmpty(CType(RptProcedReqitem.Items(SlNo).FindControl("lbldeduper"), Label).Text) Then
-                                CType(RptProcedReqitem.Items(SlNo).FindControl("lbldeduper"), Label).Text = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
+                                CType(RptProcedReqitem.Items(SlNo).FindControl("lbldeduper"), Label).Text = FormatNumber(0, Convert.ToInt32(decimalCount))
                             End If
                             CType(procodctl.FindControl("txtDeductPerc"), HtmlInputText).Value = FormatNumber(CType(RptProcedReqitem.Items(SlNo).FindControl("lbldeduper"), Label).Text, Convert.ToInt32(decimalCount))
                             If String.IsNullOrEmpty(CType(RptProcedReqitem.Items(SlNo).FindControl("lbldeduct"), Label).Text) Then
-                                CType(RptProcedReqitem.Items(SlNo).FindControl("lbldeduct"), Label).Text = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
+                                CType(RptProcedReqitem.Items(SlNo).FindControl("lbldeduct"), Label).Text = FormatNumber(0, Convert.ToInt32(decimalCount))
                             End If
                             CType(procodctl.FindControl("txtDeduct"), HtmlInputText).Value = FormatNumber(CType(RptProcedReqitem.Items(SlNo).FindControl("lbldeduct"), Label).Text, Convert.ToInt32(decimalCount))
                             If String.IsNullOrEmpty(CType(RptProcedReqitem.Items(SlNo).FindControl("lblcoper"), Label).Text) Then
-                                CType(RptProcedReqitem.Items(SlNo).FindControl("lblcoper"), Label).Text = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
+                                CType(RptProcedReqitem.Items(SlNo).FindControl("lblcoper"), Label).Text = FormatNumber(0, Convert.ToInt32(decimalCount))
                             End If
                             CType(procodctl.FindControl("txtCoPaymentPerc"), HtmlInputText).Value = FormatNumber(CType(RptProcedReqitem.Items(SlNo).FindControl("lblcoper"), Label).Text, Convert.ToInt32(decimalCount))
                             If String.IsNullOrEmpty(CType(RptProcedReqitem.Items(SlNo).FindControl("lblcopay"), Label).Text) Then
-                                CType(RptProcedReqitem.Items(SlNo).FindControl("lblcopay"), Label).Text = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
+                                CType(RptProcedReqitem.Items(SlNo).FindControl("lblcopay"), Label).Text = FormatNumber(0, Convert.ToInt32(decimalCount))
                             End If
                             CType(procodctl.FindControl("txtCopaymentAmount"), HtmlInputText).Value = FormatNumber(CType(RptProcedReqitem.Items(SlNo).FindControl("lblcopay"), Label).Text, Convert.ToInt32(decimalCount))
 
@@ -706,17 +706,17 @@ Partial Class OP_OPBilling
                     CType(procod.FindControl("txtAlias"), HtmlInputText).Value = ""
                     CType(procod.FindControl("TxtProcedurelist"), HtmlInputText).Value = ""
                     CType(procod.FindControl("txtproDoctor"), HtmlInputText).Value = ""
-                    CType(procod.FindControl("txtUnits"), HtmlInputText).Value = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
-                    CType(procod.FindControl("txtRate"), HtmlInputText).Value = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
+                    CType(procod.FindControl("txtUnits"), HtmlInputText).Value = FormatNumber(0, Convert.ToInt32(decimalCount))
+                    CType(procod.FindControl("txtRate"), HtmlInputText).Value = FormatNumber(0, Convert.ToInt32(decimalCount))
                     CType(procod.FindControl("txtDiscPercentage"), HtmlInputText).Value = FormatNumber(0, 2)
-                    CType(procod.FindControl("txtDiscAmount"), HtmlInputText).Value = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
-                    CType(procod.FindControl("txtNetAmount"), HtmlInputText).Value = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
-                    CType(procod.FindControl("txtDeductPerc"), HtmlInputText).Value = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
-                    CType(procod.FindControl("txtDeduct"), HtmlInputText).Value = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
-                    CType(procod.FindControl("txtCoPaymentPerc"), HtmlInputText).Value = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
-                    CType(procod.FindControl("txtCopaymentAmount"), HtmlInputText).Value = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
+                    CType(procod.FindControl("txtDiscAmount"), HtmlInputText).Value = FormatNumber(0, Convert.ToInt32(decimalCount))
+                    CType(procod.FindControl("txtNetAmount"), HtmlInputText).Value = FormatNumber(0, Convert.ToInt32(decimalCount))
+                    CType(procod.FindControl("txtDeductPerc"), HtmlInputText).Value = FormatNumber(0, Convert.ToInt32(decimalCount))
+                    CType(procod.FindControl("txtDeduct"), HtmlInputText).Value = FormatNumber(0, Convert.ToInt32(decimalCount))
+                    CType(procod.FindControl("txtCoPaymentPerc"), HtmlInputText).Value = FormatNumber(0, Convert.ToInt32(decimalCount))
+                    CType(procod.FindControl("txtCopaymentAmount"), HtmlInputText).Value = FormatNumber(0, Convert.ToInt32(decimalCount))
                     CType(procod.FindControl("txtDiscAuthority"), HtmlInputText).Value = ""
-                    CType(procod.FindControl("chkInsured"), CheckBox).Checked = "False"
+                    CType(procod.FindControl("chkInsured"), CheckBox).Checked = False
                     CType(procod.FindControl("txtDiscountCategory"), HtmlInputText).Value = ""
 
 
@@ -728,13 +728,13 @@ Partial Class OP_OPBilling
                     CType(procod.FindControl("txtTax"), HtmlInputText).Value = ""
                     CType(procod.FindControl("hdnTaxDesc"), HtmlInputHidden).Value = ""
                     CType(procod.FindControl("hdnTaxCode"), HtmlInputHidden).Value = ""
-                    CType(procod.FindControl("hdnTaxPer"), HtmlInputHidden).Value = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
-                    CType(procod.FindControl("hdnTotTaxCh"), HtmlInputHidden).Value = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
-                    CType(procod.FindControl("hdnTotTaxCr"), HtmlInputHidden).Value = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
-                    CType(procod.FindControl("txtTaxper"), HtmlInputText).Value = FormatNumber(Convert.ToInt32(0), 2)
-                    CType(procod.FindControl("txtTaxAmt"), HtmlInputText).Value = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
-                    CType(procod.FindControl("hdnTotTaxCr"), HtmlInputHidden).Value = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
-                    CType(procod.FindControl("hdnTaxSplitPer"), HtmlInputHidden).Value = FormatNumber(Convert.ToInt32(0), Convert.ToInt32(decimalCount))
+                    CType(procod.FindControl("hdnTaxPer"), HtmlInputHidden).Value = FormatNumber(0, Convert.ToInt32(decimalCount))
+                    CType(procod.FindControl("hdnTotTaxCh"), HtmlInputHidden).Value = FormatNumber(0, Convert.ToInt32(decimalCount))
+                    CType(procod.FindControl("hdnTotTaxCr"), HtmlInputHidden).Value = FormatNumber(0, Convert.ToInt32(decimalCount))
+                    CType(procod.FindControl("txtTaxper"), HtmlInputText).Value = FormatNumber(0, 2)
+                    CType(procod.FindControl("txtTaxAmt"), HtmlInputText).Value = FormatNumber(0, Convert.ToInt32(decimalCount))
+                    CType(procod.FindControl("hdnTotTaxCr"), HtmlInputHidden).Value = FormatNumber(0, Convert.ToInt32(decimalCount))
+                    CType(procod.FindControl("hdnTaxSplitPer"), HtmlInputHidden).Value = FormatNumber(0, Convert.ToInt32(decimalCount))
 
                     CType(procod.FindControl("hidFootprocedureAllowZeroRate"), HtmlInputHidden).Value = "N"
                     _genFun.RunScript(Me, "InsertTaxDetails('" & HttpUtility.JavaScriptStringEncode(hidDefTaxDesc.Value) & "', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxCode.Value) & "', '', '', '', '', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxPerc.Value) & "', '" & HttpUtility.JavaScriptStringEncode(hidDefTaxSplitPerc.Value) & "');", True)

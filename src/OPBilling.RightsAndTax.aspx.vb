@@ -153,7 +153,7 @@ Partial Class OP_OPBilling
         CType(cntrl.FindControl("hidFootDoCode"), HtmlControls.HtmlInputHidden).Value = HidDocCode.Value
         ' For bill types C and M, insurance, deductible and co-payment are always off, whatever
         ' the patient's scheme.
-        If ddlBill.SelectedValue.ToString = "C" Or ddlBill.SelectedValue.ToString = "M" Then
+        If ddlBill.SelectedValue = "C" Or ddlBill.SelectedValue = "M" Then
             CType(cntrl.FindControl("chkInsured"), System.Web.UI.WebControls.CheckBox).Checked = False
             CType(cntrl.FindControl("chkInsured"), System.Web.UI.WebControls.CheckBox).Enabled = False
 

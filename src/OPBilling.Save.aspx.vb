@@ -31,11 +31,11 @@ Partial Class OP_OPBilling
             objOPBillingsDTO.PT_NO = txtPatientID.Value
             objOPBillingsDTO.SA_CODE = hidSalutation.Value
             objOPBillingsDTO.PTC_NAME = txtPatientName.Value
-            objOPBillingsDTO.RPC_CACR = ddlBill.SelectedValue.ToString
+            objOPBillingsDTO.RPC_CACR = ddlBill.SelectedValue
             objOPBillingsDTO.CU_CODE = hidCustCode.Value
             objOPBillingsDTO.DO_CODE = HidDocCode.Value
-            objOPBillingsDTO.RPN_NETAMT = lblNet.InnerText.ToString.Replace(",", "")
-            objOPBillingsDTO.RPN_TOTTAX = CDbl(FormatNumber(CStr(lblTax.InnerText.ToString.Replace(",", "")), Convert.ToInt32(decimalCount), , , TriState.False))
+            objOPBillingsDTO.RPN_NETAMT = lblNet.InnerText.Replace(",", "")
+            objOPBillingsDTO.RPN_TOTTAX = CDbl(FormatNumber(lblTax.InnerText.Replace(",", ""), Convert.ToInt32(decimalCount), , , TriState.False))
             objOPBillingsDTO.RPN_TOTTAXCH = CDbl(FormatNumber(hidTotalTaxCash.Value, Convert.ToInt32(decimalCount), , , TriState.False))
             objOPBillingsDTO.RPN_TOTTAXCR = CDbl(FormatNumber(hidTotalTaxCredit.Value, Convert.ToInt32(decimalCount), , , TriState.False))
 
@@ -55,12 +55,12 @@ Partial Class OP_OPBilling
             Dim dtSystemDate As DateTime
             _genFun.ConvertToDate(strDate, dtSystemDate, "dd/MM/yyyy hh:mm:ss tt")
             objOPBillingsDTO.RPD_DATE = dtSystemDate
-            objOPBillingsDTO.RP_NO = OPBillBLL.GetRPNo(Session("OutletCode").ToString, ddlBill.SelectedValue.ToString, Session("HoCode").ToString)
+            objOPBillingsDTO.RP_NO = OPBillBLL.GetRPNo(Session("OutletCode").ToString, ddlBill.SelectedValue, Session("HoCode").ToString)
             objOPBillingsDTO.RPC_ENT = "B"
             objOPBillingsDTO.CN_CODE = Session("CounterCode").ToString
             objOPBillingsDTO.RPC_SLNO = OPBillBLL.GetRPSlNo(Date.Now.Year, Session("HoCode").ToString).Remove(0, 2).Insert(0, Session("HoCode").ToString)
-            objOPBillingsDTO.RPN_GROAMT = lblGross.InnerText.ToString.Replace(",", "")
-            objOPBillingsDTO.RPN_DISAMT = lblDiscount.InnerText.ToString.Replace(",", "")
+            objOPBillingsDTO.RPN_GROAMT = lblGross.InnerText.Replace(",", "")
+            objOPBillingsDTO.RPN_DISAMT = lblDiscount.InnerText.Replace(",", "")
             objOPBillingsDTO.RPN_REFUND = "0.00"
             objOPBillingsDTO.RPN_COLLECTED = "0.00"
             objOPBillingsDTO.RPN_ADJPAID = "0.00"
@@ -71,12 +71,12 @@ Partial Class OP_OPBilling
 
             Dim dtLabId = OPBillBLL.GetLabOutlet(Session("HoCode"))
             If dtLabId.Rows.Count > 0 Then
-                If ddlBill.SelectedValue <> "O" And dtLabId.Rows(0).Item("OPC_SEP_CASHCOLLECTION").ToString = "Y" And (Convert.ToDecimal(IIf(lblPatientPay.InnerText.ToString.Replace(",", "") = "", "0", lblPatientPay.InnerText.ToString.Replace(",", ""))) > 0) Then
+                If ddlBill.SelectedValue <> "O" And dtLabId.Rows(0).Item("OPC_SEP_CASHCOLLECTION").ToString = "Y" And (Convert.ToDecimal(IIf(lblPatientPay.InnerText.Replace(",", "") = "", "0", lblPatientPay.InnerText.Replace(",", ""))) > 0) Then
                     objOPBillingsDTO.RPC_CANCEL = "P"
                     objOPBillingsDTO.RPD_COLLDATE = Nothing
                     objOPBillingsDTO.RPC_COLLUSCODE = ""
                     objOPBillingsDTO.RPC_COLLCNCODE = ""
-                ElseIf ddlBill.SelectedValue <> "O" And dtLabId.Rows(0).Item("OPC_SEP_CASHCOLLECTION").ToString = "N" Or dtLabId.Rows(0).Item("OPC_SEP_CASHCOLLECTION").ToString = "Y" And (Convert.ToDecimal(IIf(lblPatientPay.InnerText.ToString.Replace(",", "") = "", "0", lblPatientPay.InnerText.ToString.Replace(",", ""))) <= 0) Then
+                ElseIf ddlBill.SelectedValue <> "O" And dtLabId.Rows(0).Item("OPC_SEP_CASHCOLLECTION").ToString = "N" Or dtLabId.Rows(0).Item("OPC_SEP_CASHCOLLECTION").ToString = "Y" And (Convert.ToDecimal(IIf(lblPatientPay.InnerText.Replace(",", "") = "", "0", lblPatientPay.InnerText.Replace(",", ""))) <= 0) Then
                     objOPBillingsDTO.RPC_CANCEL = ""
                     objOPBillingsDTO.RPD_COLLDATE = objOPBillingsDTO.RPD_DATE
                     objOPBillingsDTO.RPC_COLLUSCODE = Session("UserCode")
@@ -112,7 +112,7 @@ Partial Class OP_OPBilling
             objOPBillingsDTO.RPC_NO = txtchqnoPOP.Value
 
             If ddlBankpymt.SelectedValue <> "0" Then
-                Dim Banktrans() = ddlBankpymt.SelectedValue.ToString.Split(","c)
+                Dim Banktrans() = ddlBankpymt.SelectedValue.Split(","c)
                 If Banktrans.Length > 0 Then
                     objOPBillingsDTO.Rpc_Banktranstype = Banktrans(0)
                     If Banktrans(0) = "B" Then
@@ -124,7 +124,7 @@ Partial Class OP_OPBilling
                 End If
             End If
             If ddlSwipe.SelectedValue <> "0" Then
-                Dim swipeMode() = ddlSwipe.SelectedValue.ToString.Split(","c)
+                Dim swipeMode() = ddlSwipe.SelectedValue.Split(","c)
                 If swipeMode.Length > 0 Then
                     If swipeMode(0) <> "" Then
                         objOPBillingsDTO.Bkc_Code = swipeMode(0)
@@ -139,11 +139,11 @@ Partial Class OP_OPBilling
                 End If
             End If
             objOPBillingsDTO.VSC_SLNO = hdvisitslno.Value
-            objOPBillingsDTO.RPN_TOTDEDUCT = lblDuduct.InnerText.ToString.Replace(",", "")
-            objOPBillingsDTO.RPN_TOTCOPAYMENT = lblCoPayment.InnerText.ToString.Replace(",", "")
-            objOPBillingsDTO.RPN_PTPAYABLE = lblPatientPay.InnerText.ToString.Replace(",", "")
+            objOPBillingsDTO.RPN_TOTDEDUCT = lblDuduct.InnerText.Replace(",", "")
+            objOPBillingsDTO.RPN_TOTCOPAYMENT = lblCoPayment.InnerText.Replace(",", "")
+            objOPBillingsDTO.RPN_PTPAYABLE = lblPatientPay.InnerText.Replace(",", "")
 
-            objOPBillingsDTO.RPN_CREDIT = lblCreditAmount.InnerText.ToString.Replace(",", "")
+            objOPBillingsDTO.RPN_CREDIT = lblCreditAmount.InnerText.Replace(",", "")
 
             objOPBillingsDTO.RPN_ADVANCE = Convert.ToDecimal(Val(hidadvance.Value))
 
@@ -170,9 +170,9 @@ Partial Class OP_OPBilling
                 objOPBillingsDTO.RPN_ACTCREDIT = 0
             End If
             If hidSettlement.Value = "Y" Then
-                objOPBillingsDTO.RPN_CASH = txtcashsettle.Value.ToString.Replace(",", "")
-                objOPBillingsDTO.RPN_CARD = txtcreditPOP.Value.ToString.Replace(",", "")
-                objOPBillingsDTO.RPN_CHEQUE = txtcheqPOP.Value.ToString.Replace(",", "")
+                objOPBillingsDTO.RPN_CASH = txtcashsettle.Value.Replace(",", "")
+                objOPBillingsDTO.RPN_CARD = txtcreditPOP.Value.Replace(",", "")
+                objOPBillingsDTO.RPN_CHEQUE = txtcheqPOP.Value.Replace(",", "")
             End If
 
             objOPBillingsDTO.INS_SLNO = hdninsslno.Value
@@ -210,7 +210,7 @@ Partial Class OP_OPBilling
                         objOPBillingsDetailsDto.PD_CODE = CType(.Items(j).FindControl("hidProcdreCode"), HtmlControls.HtmlInputHidden).Value
                         objOPBillingsDetailsDto.DO_CODE = CType(.Items(j).FindControl("hidProDoCode"), HtmlControls.HtmlInputHidden).Value
                         objOPBillingsDetailsDto.RPN_QTY = CType(.Items(j).FindControl("lblunit"), Label).Text
-                        objOPBillingsDetailsDto.RPN_RATE = CType(.Items(j).FindControl("lblrate"), Label).Text.ToString.Replace(",", "")
+                        objOPBillingsDetailsDto.RPN_RATE = CType(.Items(j).FindControl("lblrate"), Label).Text.Replace(",", "")
                         objOPBillingsDetailsDto.RPN_DISPER = FormatNumber(CType(.Items(j).FindControl("lbldicper"), Label).Text, Convert.ToInt32(decimalCount), , , TriState.False).ToString.Replace(",", "")
                         objOPBillingsDetailsDto.RPN_DISAMT = FormatNumber(CType(.Items(j).FindControl("lbldisamt"), Label).Text, Convert.ToInt32(decimalCount), , , TriState.False).ToString.Replace(",", "")
                         objOPBillingsDetailsDto.DA_CODE = CType(.Items(j).FindControl("hidDcAuthCode"), HtmlControls.HtmlInputHidden).Value

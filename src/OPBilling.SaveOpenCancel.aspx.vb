@@ -103,9 +103,9 @@ Partial Class OP_OPBilling
                             _genFun.RunScript(Me, "ShowError('Info','Data saved successfully');$('#btSave').removeAttr('disabled');$('#divLoading').css('display', 'none');$('#txtPatientID').focus();", False)
                         End If
                         If hdfrom.Value = "op" Then
-                            hdvisitslno.Value = CType(Request("visitslno"), String)
-                            HidDocCode.Value = CType(Request("doccode"), String)
-                            Dim SelDoctors As String = System.Web.HttpUtility.JavaScriptStringEncode(CType(Request("SelDoctors"), String))
+                            hdvisitslno.Value = Request("visitslno")
+                            HidDocCode.Value = Request("doccode")
+                            Dim SelDoctors As String = System.Web.HttpUtility.JavaScriptStringEncode(Request("SelDoctors"))
                             _genFun.RunScript(Me, "window.parent.$('#CallingPageDiv').attr('src', '../OP/ConsolidateBill.aspx?from=OPB&rpcslno=' + $('#hdrpcslno').val() + '&ptno=' + $('#hdptno').val() + '&visitslno=' + $('#hdvisitslno').val()+ '&opcslno=' + $('#hdnopcslno').val() + '&opno=' + $('#hdnopno').val()+'&DoCode=' + $('#HidDocCode').val()+'&isupdate='+$('#hdnupdated').val() + '&SelDoctors=" + SelDoctors & "');$('#divLoading').css('display', 'none');", False)
                         End If
                     End If
@@ -150,9 +150,9 @@ Partial Class OP_OPBilling
                             Clear()
                             _genFun.RunScript(Me, "ShowError('Info','Data Updated Successfully');$('#btSave').removeAttr('disabled');$('#divLoading').css('display', 'none');", False)
                             If hdfrom.Value = "op" Then
-                                hdvisitslno.Value = CType(Request("visitslno"), String)
-                                HidDocCode.Value = CType(Request("doccode"), String)
-                                Dim SelDoctors As String = System.Web.HttpUtility.JavaScriptStringEncode(CType(Request("SelDoctors"), String))
+                                hdvisitslno.Value = Request("visitslno")
+                                HidDocCode.Value = Request("doccode")
+                                Dim SelDoctors As String = System.Web.HttpUtility.JavaScriptStringEncode(Request("SelDoctors"))
                                 _genFun.RunScript(Me, "window.parent.$('#CallingPageDiv').attr('src', '../OP/ConsolidateBill.aspx?from=OPB&rpcslno=' + $('#hdrpcslno').val() + '&ptno=' + $('#hdptno').val() + '&visitslno=' + $('#hdvisitslno').val()+ '&opcslno=' + $('#hdnopcslno').val() + '&opno=' + $('#hdnopno').val()+'&DoCode=' + $('#HidDocCode').val()+'&isupdate='+$('#hdnupdated').val() + '&SelDoctors=" + SelDoctors & "');$('#divLoading').css('display', 'none');", False)
                             End If
                         Else
@@ -181,9 +181,9 @@ Partial Class OP_OPBilling
                             Clear() 'clear
                             _genFun.RunScript(Me, "ShowError('Info','Data deleted successfully');$('#divLoading').css('display', 'none');", False)
                             If hdfrom.Value = "op" Then
-                                hdvisitslno.Value = CType(Request("visitslno"), String)
-                                HidDocCode.Value = CType(Request("doccode"), String)
-                                Dim SelDoctors As String = System.Web.HttpUtility.JavaScriptStringEncode(CType(Request("SelDoctors"), String))
+                                hdvisitslno.Value = Request("visitslno")
+                                HidDocCode.Value = Request("doccode")
+                                Dim SelDoctors As String = System.Web.HttpUtility.JavaScriptStringEncode(Request("SelDoctors"))
                                 _genFun.RunScript(Me, "window.parent.$('#CallingPageDiv').attr('src', '../OP/ConsolidateBill.aspx?from=OPB&rpcslno=' + $('#hdrpcslno').val() + '&ptno=' + $('#hdptno').val() + '&visitslno=' + $('#hdvisitslno').val()+ '&opcslno=' + $('#hdnopcslno').val() + '&opno=' + $('#hdnopno').val()+'&DoCode=' + $('#HidDocCode').val()+'&isupdate='+$('#hdnupdated').val() + '&SelDoctors=" + SelDoctors & "');$('#divLoading').css('display', 'none');", False)
                             End If
                         Else
@@ -302,7 +302,7 @@ Partial Class OP_OPBilling
 
 
             OPBilling.RPC_SLNO = hdrpcslno.Value
-            OPBilling.RPC_CACR = ddlBill.SelectedValue.ToString()
+            OPBilling.RPC_CACR = ddlBill.SelectedValue
             OPBilling.CU_CODE = hidCustCode.Value
             OPBilling.PT_NO = txtPatientID.Value
             OPBilling.INS_SLNO = hdninsslno.Value

@@ -39,13 +39,13 @@ Partial Class OP_OPBilling
 			oOpBilling.RPN_CREDIT = FormatNumber(lblCreditAmount.InnerText, decimalCount).ToString().Replace(",", "")
 			oOpBilling.RPN_ROUND = "0.00"
 			oOpBilling.RPD_EDDATE = DateTime.Now
-			oOpBilling.RPC_CACR = ddlBill.SelectedValue.ToString
+			oOpBilling.RPC_CACR = ddlBill.SelectedValue
 			oOpBilling.CU_CODE = hidCustCode.Value
 			oOpBilling.PT_NO = txtPatientID.Value
 			oOpBilling.INS_SLNO = hdninsslno.Value
 			oOpBilling.RPC_ACCNO = txtaccnoPOP.Value.Replace("'", "").Trim
 
-			oOpBilling.RPN_TOTTAX = FormatNumber(lblTax.InnerText.ToString().Replace(",", ""), decimalCount)
+			oOpBilling.RPN_TOTTAX = FormatNumber(lblTax.InnerText.Replace(",", ""), decimalCount)
 			oOpBilling.RPN_TOTTAXCH = FormatNumber(hidTotalTaxCash.Value, decimalCount)
 			oOpBilling.RPN_TOTTAXCR = FormatNumber(hidTotalTaxCredit.Value, decimalCount)
 			oOpBilling.RPC_TAXONNET = hdnTaxonNet.Value
@@ -75,7 +75,7 @@ Partial Class OP_OPBilling
 			If ddlBankpymt.SelectedValue <> "0" Then
 				Dim BankTransType As Char() = New Char(0) {}
 				BankTransType(0) = ","c
-				Dim BankTransTypeValue As [String]() = ddlBankpymt.SelectedValue.ToString().Split(BankTransType)
+				Dim BankTransTypeValue As [String]() = ddlBankpymt.SelectedValue.Split(BankTransType)
 				If BankTransTypeValue.Length > 0 Then
 					oOpBilling.Rpc_Banktranstype = BankTransTypeValue(0)
 					If BankTransTypeValue(0) = "B" Then
@@ -92,7 +92,7 @@ Partial Class OP_OPBilling
 				oOpBilling.Sw_Code = ddlSwipe.SelectedValue
 				Dim SwipeTransType As Char() = New Char(0) {}
 				SwipeTransType(0) = ","c
-				Dim SwipeTransTypeValue As [String]() = ddlSwipe.SelectedValue.ToString().Split(SwipeTransType)
+				Dim SwipeTransTypeValue As [String]() = ddlSwipe.SelectedValue.Split(SwipeTransType)
 
 
 				If SwipeTransTypeValue.Length > 0 Then
@@ -116,10 +116,10 @@ Partial Class OP_OPBilling
 			If ddlBill.SelectedValue = "O" Then
 			Else
 
-				oOpBilling.RPN_CASH = txtcashsettle.Value.ToString().Replace(",", "")
-				oOpBilling.RPN_CARD = txtcreditPOP.Value.ToString().Replace(",", "")
+				oOpBilling.RPN_CASH = txtcashsettle.Value.Replace(",", "")
+				oOpBilling.RPN_CARD = txtcreditPOP.Value.Replace(",", "")
 
-				oOpBilling.RPN_CHEQUE = txtcheqPOP.Value.ToString().Replace(",", "")
+				oOpBilling.RPN_CHEQUE = txtcheqPOP.Value.Replace(",", "")
 
 			End If
 
@@ -155,7 +155,7 @@ Partial Class OP_OPBilling
 				oOpBillingDetails.DO_CODE = (CType(rpt.Items(t).FindControl("hidProDoCode"), HtmlControls.HtmlInputHidden)).Value
 				oOpBillingDetails.RPN_QTY = (CType(rpt.Items(t).FindControl("lblunit"), Label)).Text
 
-				oOpBillingDetails.RPN_RATE = (CType(rpt.Items(t).FindControl("lblrate"), Label)).Text.ToString().Replace(",", "")
+				oOpBillingDetails.RPN_RATE = (CType(rpt.Items(t).FindControl("lblrate"), Label)).Text.Replace(",", "")
 
 
 				oOpBillingDetails.RPN_DISPER = FormatNumber((CType(rpt.Items(t).FindControl("lbldicper"), Label)).Text, decimalCount).ToString().Replace(",", "")
@@ -171,7 +171,7 @@ Partial Class OP_OPBilling
 				oOpBillingDetails.RPC_SLNO = oOpBilling.RPC_SLNO
 
 				oOpBillingDetails.RPC_CNT = (CType(rpt.Items(t).FindControl("hidRPCCNT"), HtmlControls.HtmlInputHidden)).Value
-				oOpBillingDetails.RPC_CACR = ddlBill.SelectedValue.ToString
+				oOpBillingDetails.RPC_CACR = ddlBill.SelectedValue
 				oOpBillingDetails.RPC_CODE = (CType(rpt.Items(t).FindControl("hidRPCCODE"), HtmlControls.HtmlInputHidden)).Value
 				oOpBillingDetails.RPN_REFUND = "0.00"
 				oOpBillingDetails.RPC_CANCEL = ""

@@ -313,8 +313,8 @@ Partial Class OP_OPBilling
                 ' branches above. The advance is capped at the patient total, so patient pay never
                 ' goes below zero because of the advance. For example, pay 500 with advance 800
                 ' gives advance 500 and patient pay 0.
-                If Val(hidadvance.Value) >= Val(dblTotpatPay) Then
-                    hidadvance.Value = Val(dblTotpatPay)
+                If Val(hidadvance.Value) >= dblTotpatPay Then
+                    hidadvance.Value = dblTotpatPay
                 End If
                 lblAdvance.InnerText = FormatNumber(Val(hidadvance.Value), Convert.ToInt32(decimalCount), , , False)
                 lblPatientPay.InnerText = FormatNumber(dblTotpatPay, Convert.ToInt32(decimalCount), , , False) - FormatNumber(lblAdvance.InnerText, Convert.ToInt32(decimalCount), , , False)
@@ -382,7 +382,7 @@ Partial Class OP_OPBilling
             End If
             ' This runs whether or not there were rows. The advance was capped above, so it holds
             ' whenever the advance covers the patient total.
-            If Val(hidadvance.Value) >= Val(dblTotpatPay) Then
+            If Val(hidadvance.Value) >= dblTotpatPay Then
                 AdvanceView(0, txtPatientID.Value, Session("HoCode").ToString())
             End If
 
