@@ -126,7 +126,7 @@ Partial Public Class OP_OPBilling
             End If
             Dim _dtAdvance, _dtCopy As New DataTable
             Dim newRow As DataRow
-            Dim _advanceBal, _Settled, _Balance As Double
+            Dim _advanceBal, _Settled As Double
             _dtCopy.Columns.Add("Ar_No")
             _dtCopy.Columns.Add("Ar_Slno")
             _dtCopy.Columns.Add("Ard_Date")
@@ -138,7 +138,6 @@ Partial Public Class OP_OPBilling
             Dim _billbll As New OPBillBLL()
             _dtAdvance = _billbll.GetAdvance(txtPatientID.Value, Session("HoCode").ToString(), "OPR", IIf(Not hidrpcslno.Value = "", hidrpcslno.Value, ""), DateTime.MinValue, "", False, DateTime.MinValue)
             _advanceBal = 0.0
-            _Balance = 0.0
             Dim tmpAdv As Double = 0.0
             Dim TotNetAmt As Double = 0.0
             Dim totadvance As Double = 0.0

@@ -25,7 +25,6 @@ Partial Class OP_OPBilling
         Dim billedtick As Boolean
         Dim appstatus As String
         dtrpardet = New DataTable
-        Dim AryRegRefNo As New ArrayList
         Dim balanceAmount As Double
         Dim Excesstotal As Double
         Dim tempamount As Double

@@ -18,11 +18,8 @@ Partial Public Class OP_OPBilling
     ''' </summary>
     Protected Sub btnPatientSearch_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim _SrvMethods As New OPBillBLL()
-        Dim _RegSrv As New RegistrationBLL()
         Dim _SrvPatReg As New PatientBLL()
-        Dim dt As New DataTable
         Dim dtNA As New DataTable
-        Dim strSQL As New System.Text.StringBuilder
         Dim objGenFun As New GenFunction
 
         Try

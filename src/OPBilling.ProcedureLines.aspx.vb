@@ -18,16 +18,12 @@ Partial Class OP_OPBilling
     Protected Sub RptProcedReq_ItemCommand(source As Object, e As System.Web.UI.WebControls.RepeaterCommandEventArgs) Handles RptProcedReq.ItemCommand
         Try
             Dim newRow As DataRow
-            Dim _dt As New DataTable
             Dim _dBilldate As New Date
             Dim copaybasedon As String
             Dim InsCount As Boolean = False
-            Dim SlNo, NoIns, i, ItemSlno As Integer
-            Dim OutNonIns As String
+            Dim SlNo, NoIns, i As Integer
             Dim NonInsDiscpercg As Double
             Dim insdiscperg As Double
-            Dim chk As CheckBox
-            Dim formodify As String
             Dim insuredFlag As String
             Dim lastUpdHtmlRow As HtmlTableRow
             Dim _genFun As New GenFunction
@@ -298,7 +294,6 @@ Partial Class OP_OPBilling
                     End If
 
                     If _DtData.Select("ItemSlno='" & CType(rpc.FindControl("hidFootItemSlno"), HtmlInputHidden).Value & "'").Count Then
-                        OutNonIns = ""
                         newRow = _DtData.[Select]("ItemSlno='" & CType(rpc.FindControl("hidFootItemSlno"), HtmlInputHidden).Value & "'").FirstOrDefault()
                         newRow("Edited") = 1
 
@@ -494,7 +489,6 @@ Partial Class OP_OPBilling
 
                             CType(procodctl.FindControl("txtDiscAuthority"), HtmlInputText).Value = CType(RptProcedReqitem.Items(SlNo).FindControl("lbldisauth"), Label).Text
                             CType(procodctl.FindControl("hidFootDiscAuthorityCode"), HtmlInputHidden).Value = CType(RptProcedReqitem.Items(SlNo).FindControl("hidDcAuthCode"), HtmlInputHidden).Value
-                            chk = CType(procodctl.FindControl("chkInsured"), CheckBox)
                             'Insured radio button
                             If CType(RptProcedReqitem.Items(SlNo).FindControl("hidInsur"), HtmlInputHidden).Value.Trim.ToUpper = "Y" Then
                                 CType(procodctl.FindControl("chkInsured"), CheckBox).Checked = True
@@ -547,7 +541,6 @@ Partial Class OP_OPBilling
 
                             CType(procodctl.FindControl("hdnTotTaxCh"), HtmlInputHidden).Value = CType(RptProcedReqitem.Items(SlNo).FindControl("hidItemTaxCash"), HtmlInputHidden).Value
                             CType(procodctl.FindControl("hdnTotTaxCr"), HtmlInputHidden).Value = CType(RptProcedReqitem.Items(SlNo).FindControl("hidItemTaxCredit"), HtmlInputHidden).Value
-                            formodify = CType(RptProcedReqitem.Items(SlNo).FindControl("hidItemTaxSplitPerc"), HtmlInputHidden).Value
                             CType(procodctl.FindControl("hdnTaxSplitPer"), HtmlInputHidden).Value = CType(RptProcedReqitem.Items(SlNo).FindControl("hidItemTaxSplitPerc"), HtmlInputHidden).Value
 
                             CType(procodctl.FindControl("hidFootprocedureAllowZeroRate"), HtmlInputHidden).Value = CType(RptProcedReqitem.Items(SlNo).FindControl("hidItemProcedureAllowZeroRate"), HtmlInputHidden).Value

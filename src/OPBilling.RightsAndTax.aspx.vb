@@ -60,8 +60,6 @@ Partial Class OP_OPBilling
     Private Sub EditDelRights()
         Dim _dt_rights As New DataTable
         Dim _menu As New MenuBLL
-        _dt_rights = New DataTable
-        Dim _strval As String = ""
 
         ' Reset on every call, so discount entry is allowed only when a matching menu row is found
         ' below.
@@ -74,8 +72,6 @@ Partial Class OP_OPBilling
             btndelete.Visible = False
             btSave.Visible = False
         End If
-        Dim sb As StringBuilder
-        sb = New StringBuilder
         Dim drights As New UserRightsDto
         Dim duprof As New UserProfileDAL
         ' Menu rows below can only switch Edit and Delete on, never off.

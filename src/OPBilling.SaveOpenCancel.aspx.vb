@@ -20,11 +20,6 @@ Partial Class OP_OPBilling
                 txtPatientID.Focus()
                 Exit Sub
             End If
-            Dim strDate As String
-            Dim dtdate As New DateTime()
-            dtdate = System.DateTime.Now.ToShortDateString()
-            strDate = dtdate.ToString("MMM dd yyyy")
-            Dim dt As New DataTable()
             Dim strbill As String = ""
             EditDelRights()
             If RptProcedReq.Items.Count <= 0 Then

@@ -10,11 +10,8 @@ Partial Class OP_OPBilling
         Dim PatientID As String
         Dim iRetVal As Integer = 0
         Dim OPBillBLL As New OPBillBLL
-        Dim PTBll As New PatientBLL
         Dim PhyData As New DataTable
         Dim objGenFun As New GenFunction
-        Dim sqlstring As New System.Text.StringBuilder
-        Dim objphysician As New DataTable
         Dim RoundNo As Integer
         Dim Visithead As DataTable
         Dim CustVisitReq As String
@@ -204,7 +201,6 @@ Partial Class OP_OPBilling
     Public Shared Function CustomerCreditLimitChecking(ByVal paramData As Dictionary(Of String, String)) As Dictionary(Of String, String)
         Dim objGenFun As New GenFunction
         Dim objVal As New Dictionary(Of String, String)
-        Dim StrCaption As String = ""
         Dim OPBillBLL As New OPBillBLL
         Dim cucode As String
         Dim cramount As Double
@@ -231,7 +227,6 @@ Partial Class OP_OPBilling
     Public Shared Function PatientCreditLimitChecking(ByVal paramData As Dictionary(Of String, String)) As Dictionary(Of String, String)
         Dim objGenFun As New GenFunction
         Dim objVal As New Dictionary(Of String, String)
-        Dim StrCaption As String = ""
         Dim OPBillBLL As New OPBillBLL
         Dim cucode As String
         Dim cramount As Double
@@ -261,7 +256,6 @@ Partial Class OP_OPBilling
     Public Shared Function OpcreditCollectionFlagCheck() As Dictionary(Of String, String)
         Dim objGenFun As New GenFunction
         Dim objVal As New Dictionary(Of String, String)
-        Dim StrCaption As String = ""
         Dim OPBillBLL As New OPBillBLL
 
         Try
@@ -290,9 +284,7 @@ Partial Class OP_OPBilling
     Public Shared Function GetCollectionDetail(ByVal paramData As Dictionary(Of String, String)) As Dictionary(Of String, String)
         Dim OPBillBLL As New OPBillBLL
         Dim objVal As New Dictionary(Of String, String)
-        Dim GetData As New DataTable
         Dim objGenFun As New GenFunction
-        Dim EmptySearch As Boolean = False
 
         Try
             Dim IPPatientDetail As New DataTable
