@@ -17,9 +17,9 @@ Partial Class OP_OPBilling
         Dim dtloadop As New DataTable
         Dim dtr As DataRow
         Dim dtrpardet As DataTable
-        Dim blledby As String
+        Dim copaybasedon As String
         Dim strVal As String
-        Dim backadded As Boolean
+        Dim backDateAllowed As Boolean
         Dim OpbillBLL As New OPBillBLL
         Dim dtparamdetails As DataTable
         Dim billedtick As Boolean
@@ -27,7 +27,7 @@ Partial Class OP_OPBilling
         dtrpardet = New DataTable
         Dim balanceAmount As Double
         Dim Excesstotal As Double
-        Dim tempamount As Double
+        Dim tenderedAmount As Double
         Dim refundAmount As Decimal
         Dim dtRegDate As Date = Nothing
 
@@ -89,13 +89,13 @@ Partial Class OP_OPBilling
             If dtloadop.Rows.Count > 0 Then
                 ' Bill-level values such as Basedon, date and totals are read from the first row
                 ' only.
-                blledby = dtloadop.Rows(0)("Basedon").ToString()
+                copaybasedon = dtloadop.Rows(0)("Basedon").ToString()
                 ' The date goes through a "dd/MM/yyyy" string, so its time part is dropped before
                 ' it reaches dtRegDate.
                 _genFun.ConvertToDate(Convert.ToDateTime(dtloadop.Rows(0)("RPD_DATE").ToString()).ToString("dd/MM/yyyy"), dtRegDate, "dd/MM/yyyy")
                 ' The result of this check decides below whether delete and row edit stay
                 ' available.
-                backadded = CheckBackDateEditing("M", dtloadop.Rows(0)("RPD_DATE"))
+                backDateAllowed = CheckBackDateEditing("M", dtloadop.Rows(0)("RPD_DATE"))
                 hidBilldate.Value = dtloadop.Rows(0)("RPD_DATE")
 
                 For i As Integer = 0 To dtloadop.Rows.Count - 1
@@ -223,15 +223,15 @@ Partial Class OP_OPBilling
 
                 ' This is the total tendered across cash, cheque and credit, with empty boxes
                 ' counting as 0.
-                tempamount = Convert.ToDouble(IIf(Not txtcashPOP.Value = "", txtcashPOP.Value, "0")) + Convert.ToDouble(IIf(Not txtcheqPOP.Value = "", txtcheqPOP.Value, "0")) + Convert.ToDouble(IIf(Not txtcreditPOP.Value = "", txtcreditPOP.Value, "0"))
+                tenderedAmount = Convert.ToDouble(IIf(Not txtcashPOP.Value = "", txtcashPOP.Value, "0")) + Convert.ToDouble(IIf(Not txtcheqPOP.Value = "", txtcheqPOP.Value, "0")) + Convert.ToDouble(IIf(Not txtcreditPOP.Value = "", txtcreditPOP.Value, "0"))
                 If Excesstotal >= 0 Then
                     txtreturnamt.Value = FormatNumber(Excesstotal, CInt(decimalCount), , , TriState.False)
                     ' Total settled is the amount tendered minus the amount returned. For example,
                     ' 500 - 0 = 500.
-                    txttotalsettle.Value = FormatNumber(tempamount - (Convert.ToDouble(IIf(Not txtreturnamt.Value = "", txtreturnamt.Value, "0"))), CInt(decimalCount), , , TriState.False)
+                    txttotalsettle.Value = FormatNumber(tenderedAmount - (Convert.ToDouble(IIf(Not txtreturnamt.Value = "", txtreturnamt.Value, "0"))), CInt(decimalCount), , , TriState.False)
                     lblretnamt.InnerText = "Return Amount"
                 Else
-                    txttotalsettle.Value = FormatNumber(tempamount, CInt(decimalCount), , , TriState.False)
+                    txttotalsettle.Value = FormatNumber(tenderedAmount, CInt(decimalCount), , , TriState.False)
                     txtreturnamt.Value = FormatNumber(Excesstotal, CInt(decimalCount), , , TriState.False)
                     lblretnamt.InnerText = "Pending Amount"
                 End If
@@ -255,7 +255,7 @@ Partial Class OP_OPBilling
                 ' allowed, and the bill is not billed (unless the page came from "op"). If any row
                 ' fails this, the page-wide delete and add controls are locked, not just that
                 ' row's.
-                If Not (CType(RptProcedReq.Items(i).FindControl("hidRPCCODE"), HtmlInputHidden).Value = "OT") Or Not (backadded) Or ((billedtick) And Not (Request("from") = "op")) Then
+                If Not (CType(RptProcedReq.Items(i).FindControl("hidRPCCODE"), HtmlInputHidden).Value = "OT") Or Not (backDateAllowed) Or ((billedtick) And Not (Request("from") = "op")) Then
                     CType(RptProcedReq.Items(i).FindControl("imgDelete"), ImageButton).Visible = False
                     btndelete.Visible = False
 
@@ -263,7 +263,7 @@ Partial Class OP_OPBilling
 
                     ' The row's edit button is hidden when back-dating is disallowed or the bill
                     ' is billed, even when the request came from "op".
-                    If Not (backadded) Or billedtick Then
+                    If Not (backDateAllowed) Or billedtick Then
                         CType(RptProcedReq.Items(i).FindControl("ImageButton1"), ImageButton).Visible = False
                     End If
                     If billedtick Then
@@ -312,11 +312,11 @@ Partial Class OP_OPBilling
             ' The copay panels are switched only when an insurance serial is present. A Basedon
             ' value other than N, G or D leaves the panels as they are.
             If Not hdninsslno.Value = "" Then
-                If blledby = "N" Then
+                If copaybasedon = "N" Then
                     _genFun.RunScript(Me, "$('#DivCopayNet').show(); $('#DivCopayGross').hide();$('#DivDiscountAftCopay').hide();", True)
-                ElseIf blledby = "G" Then
+                ElseIf copaybasedon = "G" Then
                     _genFun.RunScript(Me, "$('#DivCopayGross').show(); $('#DivCopayNet').hide();$('#DivDiscountAftCopay').hide();", True)
-                ElseIf blledby = "D" Then
+                ElseIf copaybasedon = "D" Then
                     _genFun.RunScript(Me, "$('#DivDiscountAftCopay').show(); $('#DivCopayNet').hide();$('#DivCopayGross').hide();", True)
 
                 End If

@@ -10,9 +10,9 @@ Partial Class OP_OPBilling
         Dim PatientID As String
         Dim iRetVal As Integer = 0
         Dim OPBillBLL As New OPBillBLL
-        Dim PhyData As New DataTable
+        Dim InsuranceData As New DataTable
         Dim objGenFun As New GenFunction
-        Dim RoundNo As Integer
+        Dim VisitCount As Integer
         Dim Visithead As DataTable
         Dim CustVisitReq As String
         Dim VisitBasedOnOpcredit As String
@@ -26,11 +26,11 @@ Partial Class OP_OPBilling
             End If
             If ddlBill.SelectedValue <> "M" Then
                 If hdfrom.Value = "op" Then
-                    PhyData = OPBillBLL.GetRPInsslno(BillDate, PatientID, Session("HoCode").ToString, hdvisitslno.Value)
-                    If PhyData.Rows.Count > 0 Then
-                        hdninsslno.Value = PhyData.Rows(0).Item("INS_SLNO").ToString
-                        hdnsccode.Value = PhyData.Rows(0).Item("SC_CODE").ToString
-                        lblinsurance.InnerHtml = PhyData.Rows(0).Item("SCC_DESC").ToString
+                    InsuranceData = OPBillBLL.GetRPInsslno(BillDate, PatientID, Session("HoCode").ToString, hdvisitslno.Value)
+                    If InsuranceData.Rows.Count > 0 Then
+                        hdninsslno.Value = InsuranceData.Rows(0).Item("INS_SLNO").ToString
+                        hdnsccode.Value = InsuranceData.Rows(0).Item("SC_CODE").ToString
+                        lblinsurance.InnerHtml = InsuranceData.Rows(0).Item("SCC_DESC").ToString
                     Else
                         hdninsslno.Value = ""
                         hdnsccode.Value = ""
@@ -48,8 +48,8 @@ Partial Class OP_OPBilling
                 If ddlBill.SelectedValue = "R" And hidCustCode.Value <> "" Then
                     CustVisitReq = OPBillBLL.VisitReqForCustomer(hidCustCode.Value)
                     If CustVisitReq = "Y" Then
-                        RoundNo = OPBillBLL.GetPatientVisitCount(PatientID, BillDate, Session("HoCode"))
-                        If RoundNo = 0 Then
+                        VisitCount = OPBillBLL.GetPatientVisitCount(PatientID, BillDate, Session("HoCode"))
+                        If VisitCount = 0 Then
                             objGenFun.RunScript(Me, "ShowError('Warning','This Patient does not have OP Visit on " & BillDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "');", False)
                             hidVisit.Value = 1
                             iRetVal = 1
@@ -173,11 +173,11 @@ Partial Class OP_OPBilling
                         hdvisitslno.Value = IIf(IsDBNull(Visithead.Rows(0).Item("Vsc_Slno")), "", Visithead.Rows(0).Item("Vsc_Slno"))
                     End If
                 End If
-                PhyData = OPBillBLL.GetRPInsslno(BillDate, PatientID, Session("HoCode").ToString, hdvisitslno.Value)
-                If PhyData.Rows.Count > 0 Then
-                    hdninsslno.Value = PhyData.Rows(0).Item("INS_SLNO").ToString
-                    hdnsccode.Value = PhyData.Rows(0).Item("SC_CODE").ToString
-                    lblinsurance.InnerHtml = PhyData.Rows(0).Item("SCC_DESC").ToString
+                InsuranceData = OPBillBLL.GetRPInsslno(BillDate, PatientID, Session("HoCode").ToString, hdvisitslno.Value)
+                If InsuranceData.Rows.Count > 0 Then
+                    hdninsslno.Value = InsuranceData.Rows(0).Item("INS_SLNO").ToString
+                    hdnsccode.Value = InsuranceData.Rows(0).Item("SC_CODE").ToString
+                    lblinsurance.InnerHtml = InsuranceData.Rows(0).Item("SCC_DESC").ToString
                 Else
                     hdninsslno.Value = ""
                     hdnsccode.Value = ""
@@ -287,34 +287,34 @@ Partial Class OP_OPBilling
         Dim objGenFun As New GenFunction
 
         Try
-            Dim IPPatientDetail As New DataTable
-            IPPatientDetail = OPBillBLL.GetRPLoadOPBill(paramData("Rpc_Slno"), "")
+            Dim BillDetail As New DataTable
+            BillDetail = OPBillBLL.GetRPLoadOPBill(paramData("Rpc_Slno"), "")
 
-            If IPPatientDetail.Rows.Count > 0 Then
+            If BillDetail.Rows.Count > 0 Then
                 objVal.Add("Success", "Y")
-                objVal.Add("Cash", IIf(IsDBNull(IPPatientDetail.Rows(0).Item("Rpn_Cash")), 0, IPPatientDetail.Rows(0).Item("Rpn_Cash")))
-                objVal.Add("Cheque", IIf(IsDBNull(IPPatientDetail.Rows(0).Item("Rpn_Cheque")), 0, IPPatientDetail.Rows(0).Item("Rpn_Cheque")))
-                objVal.Add("Card", IIf(IsDBNull(IPPatientDetail.Rows(0).Item("Rpn_Card")), 0, IPPatientDetail.Rows(0).Item("Rpn_Card")))
-                objVal.Add("Bp_Code", IIf(IPPatientDetail.Rows(0).Item("Bp_Code").ToString = ",", "0", IPPatientDetail.Rows(0).Item("Bp_Code").ToString))
-                objVal.Add("Rpn_No", IIf(IsDBNull(IPPatientDetail.Rows(0).Item("Rpc_No").ToString), "", IPPatientDetail.Rows(0).Item("Rpc_No").ToString))
-                If IPPatientDetail.Rows(0).Item("Rpd_ChqDate").ToString <> "" Then
-                    objVal.Add("Rpd_ChqDate", objGenFun.GetDateString(IPPatientDetail.Rows(0).Item("Rpd_ChqDate"), "dd/MM/yyyy"))
+                objVal.Add("Cash", IIf(IsDBNull(BillDetail.Rows(0).Item("Rpn_Cash")), 0, BillDetail.Rows(0).Item("Rpn_Cash")))
+                objVal.Add("Cheque", IIf(IsDBNull(BillDetail.Rows(0).Item("Rpn_Cheque")), 0, BillDetail.Rows(0).Item("Rpn_Cheque")))
+                objVal.Add("Card", IIf(IsDBNull(BillDetail.Rows(0).Item("Rpn_Card")), 0, BillDetail.Rows(0).Item("Rpn_Card")))
+                objVal.Add("Bp_Code", IIf(BillDetail.Rows(0).Item("Bp_Code").ToString = ",", "0", BillDetail.Rows(0).Item("Bp_Code").ToString))
+                objVal.Add("Rpn_No", IIf(IsDBNull(BillDetail.Rows(0).Item("Rpc_No").ToString), "", BillDetail.Rows(0).Item("Rpc_No").ToString))
+                If BillDetail.Rows(0).Item("Rpd_ChqDate").ToString <> "" Then
+                    objVal.Add("Rpd_ChqDate", objGenFun.GetDateString(BillDetail.Rows(0).Item("Rpd_ChqDate"), "dd/MM/yyyy"))
                 Else
                     objVal.Add("Rpd_ChqDate", "")
                 End If
-                objVal.Add("Rpc_AccNo", IIf(IsDBNull(IPPatientDetail.Rows(0).Item("Rpc_AccNo").ToString), "", IPPatientDetail.Rows(0).Item("Rpc_AccNo").ToString))
-                objVal.Add("Rpc_Name", IIf(IsDBNull(IPPatientDetail.Rows(0).Item("Rpc_Name").ToString), "", IPPatientDetail.Rows(0).Item("Rpc_Name").ToString))
-                objVal.Add("Bkc_Code", IIf(IsDBNull(IPPatientDetail.Rows(0).Item("Bkc_Code").ToString), "", IPPatientDetail.Rows(0).Item("Bkc_Code").ToString))
-                objVal.Add("Rpc_CardNo", IIf(IsDBNull(IPPatientDetail.Rows(0).Item("Rpc_CardNo").ToString), "", IPPatientDetail.Rows(0).Item("Rpc_CardNo").ToString))
-                objVal.Add("Rpc_CardName", IIf(IsDBNull(IPPatientDetail.Rows(0).Item("Rpc_CardName").ToString), "", IPPatientDetail.Rows(0).Item("Rpc_CardName").ToString))
-                If IPPatientDetail.Rows(0).Item("Rpd_Expdate").ToString <> "" Then
-                    objVal.Add("Rpd_Expdate", objGenFun.GetDateString(IPPatientDetail.Rows(0).Item("Rpd_Expdate"), "dd/MM/yyyy"))
+                objVal.Add("Rpc_AccNo", IIf(IsDBNull(BillDetail.Rows(0).Item("Rpc_AccNo").ToString), "", BillDetail.Rows(0).Item("Rpc_AccNo").ToString))
+                objVal.Add("Rpc_Name", IIf(IsDBNull(BillDetail.Rows(0).Item("Rpc_Name").ToString), "", BillDetail.Rows(0).Item("Rpc_Name").ToString))
+                objVal.Add("Bkc_Code", IIf(IsDBNull(BillDetail.Rows(0).Item("Bkc_Code").ToString), "", BillDetail.Rows(0).Item("Bkc_Code").ToString))
+                objVal.Add("Rpc_CardNo", IIf(IsDBNull(BillDetail.Rows(0).Item("Rpc_CardNo").ToString), "", BillDetail.Rows(0).Item("Rpc_CardNo").ToString))
+                objVal.Add("Rpc_CardName", IIf(IsDBNull(BillDetail.Rows(0).Item("Rpc_CardName").ToString), "", BillDetail.Rows(0).Item("Rpc_CardName").ToString))
+                If BillDetail.Rows(0).Item("Rpd_Expdate").ToString <> "" Then
+                    objVal.Add("Rpd_Expdate", objGenFun.GetDateString(BillDetail.Rows(0).Item("Rpd_Expdate"), "dd/MM/yyyy"))
                 Else
                     objVal.Add("Rpd_Expdate", "")
                 End If
-                objVal.Add("Rpc_Banktranstype", IIf(IsDBNull(IPPatientDetail.Rows(0).Item("Rpc_Banktranstype").ToString), "", IPPatientDetail.Rows(0).Item("Rpc_Banktranstype").ToString))
-                objVal.Add("Rpc_CcAuthCode", IIf(IsDBNull(IPPatientDetail.Rows(0).Item("Rpc_CcAuthCode").ToString), "", IPPatientDetail.Rows(0).Item("Rpc_CcAuthCode").ToString))
-                objVal.Add("Sw_code", IIf(IPPatientDetail.Rows(0).Item("Sw_code").ToString = ",", "", IPPatientDetail.Rows(0).Item("Sw_code").ToString))
+                objVal.Add("Rpc_Banktranstype", IIf(IsDBNull(BillDetail.Rows(0).Item("Rpc_Banktranstype").ToString), "", BillDetail.Rows(0).Item("Rpc_Banktranstype").ToString))
+                objVal.Add("Rpc_CcAuthCode", IIf(IsDBNull(BillDetail.Rows(0).Item("Rpc_CcAuthCode").ToString), "", BillDetail.Rows(0).Item("Rpc_CcAuthCode").ToString))
+                objVal.Add("Sw_code", IIf(BillDetail.Rows(0).Item("Sw_code").ToString = ",", "", BillDetail.Rows(0).Item("Sw_code").ToString))
             Else
                 objVal.Add("Success", "N")
             End If

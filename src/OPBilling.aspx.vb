@@ -103,7 +103,7 @@ Partial Class OP_OPBilling
             Dim dblTotpatPay As Double = 0
             Dim dblTotDisc As Double = 0
             Dim dblactcredit As Double = 0
-            Dim dbltaxcredit As Double = 0
+            Dim dbltax As Double = 0
             Dim dblTotTax As Double = 0
             Dim dbltaxcash As Double = 0
             Dim dblTaxamtcredit As Double = 0
@@ -132,10 +132,10 @@ Partial Class OP_OPBilling
 
                         ' A null tax leaves this row's tax at 0 and adds nothing to the tax total.
                         If Not IsDBNull(_DtData.Rows(i).Item("TotTaxAmount")) Then
-                            dbltaxcredit = Convert.ToDouble(_DtData.Rows(i).Item("TotTaxAmount").ToString)
-                            dblTotTax += dbltaxcredit
+                            dbltax = Convert.ToDouble(_DtData.Rows(i).Item("TotTaxAmount").ToString)
+                            dblTotTax += dbltax
                         Else
-                            dbltaxcredit = 0
+                            dbltax = 0
                         End If
 
                         If Not IsDBNull(_DtData.Rows(i).Item("TotTaxAmountCash")) Then
@@ -178,7 +178,7 @@ Partial Class OP_OPBilling
                             ' on credit.
                             dblTotNonIn = dblTotNonIn + dblTotNetNon
 
-                            dblTotpatPay = dblTotpatPay + dblTotNetNon + dbltaxcredit
+                            dblTotpatPay = dblTotpatPay + dblTotNetNon + dbltax
 
                         ElseIf ddlBill.SelectedValue = "M" Then
                             ' An M bill zeroes credit, non-insured and patient totals on every
@@ -194,7 +194,7 @@ Partial Class OP_OPBilling
                             ' below, charges the patient instead.
                             If hdnsccode.Value = "" Then
 
-                                dblCreditAmount = dblCreditAmount + dblTotNetNon + dbltaxcredit
+                                dblCreditAmount = dblCreditAmount + dblTotNetNon + dbltax
                                 If strcashInsur = "N" Then
                                     dblactcredit = dblactcredit + dblTotNetNon
                                 End If
@@ -205,7 +205,7 @@ Partial Class OP_OPBilling
                                 If _DtData.Rows(i).Item("Insured").ToString = "N" Then
                                     dblCreditAmount = dblCreditAmount + 0
                                     dblTotNonIn = dblTotNonIn + dblTotNetNon
-                                    dblTotpatPay = dblTotpatPay + dblTotNetNon + dbltaxcredit
+                                    dblTotpatPay = dblTotpatPay + dblTotNetNon + dbltax
                                 Else
                                     ' An insured row under a scheme is split between the patient
                                     ' and credit. The co-payment plus deductible goes to the
@@ -228,12 +228,12 @@ Partial Class OP_OPBilling
                             If hdnsccode.Value = "" Then
                                 dblCreditAmount += 0
                                 dblTotNonIn = dblTotNonIn + dblTotNetNon
-                                dblTotpatPay = dblTotpatPay + dblTotNetNon + dbltaxcredit
+                                dblTotpatPay = dblTotpatPay + dblTotNetNon + dbltax
                             Else
                                 If _DtData.Rows(i).Item("Insured").ToString = "N" Then
                                     dblCreditAmount = dblCreditAmount + 0
                                     dblTotNonIn = dblTotNonIn + dblTotNetNon
-                                    dblTotpatPay = dblTotpatPay + dblTotNetNon + dbltaxcredit
+                                    dblTotpatPay = dblTotpatPay + dblTotNetNon + dbltax
                                 Else
                                     dblCreditAmount = dblCreditAmount + (dblTotNetNon - (dblTotCoPay + dblTotDeduct)) + dblTaxamtcredit
                                     If strcashInsur = "N" Then
@@ -326,11 +326,11 @@ Partial Class OP_OPBilling
                 ' compared, and empty fields count as 0.
                 Dim dblNetPatPayable As Double = Convert.ToDouble(IIf(Not txtpatpayPOP.Value = "", txtpatpayPOP.Value, "0")) - (Convert.ToDouble(IIf(Not txtcheqPOP.Value = "", txtcheqPOP.Value, "0")) + Convert.ToDouble(IIf(Not txtcreditPOP.Value = "", txtcreditPOP.Value, "0")))
 
-                Dim dblCashSettle As Double = 0
+                Dim dblExcess As Double = 0
                 If dblNetPatPayable >= Convert.ToDouble(IIf(Not txtcashPOP.Value = "", txtcashPOP.Value, "0")) Then
                     txtcashsettle.Value = FormatNumber(Convert.ToDouble(IIf(Not txtcashPOP.Value = "", txtcashPOP.Value, "0")), Convert.ToInt32(decimalCount), , , False)
 
-                    dblCashSettle = dblNetPatPayable - Convert.ToDouble(IIf(Not txtcashPOP.Value = "", txtcashPOP.Value, "0"))
+                    dblExcess = dblNetPatPayable - Convert.ToDouble(IIf(Not txtcashPOP.Value = "", txtcashPOP.Value, "0"))
 
                 Else
                     txtcashsettle.Value = FormatNumber(dblNetPatPayable, Convert.ToInt32(decimalCount), , , False)
@@ -338,17 +338,17 @@ Partial Class OP_OPBilling
                     ' becomes the return amount. For example, payable 400 and cash 500 give settle
                     ' 400, return 100, and a total settled of cash plus cheque plus credit minus
                     ' 100.
-                    dblCashSettle = Convert.ToDouble(IIf(Not txtcashPOP.Value = "", txtcashPOP.Value, "0")) - dblNetPatPayable
+                    dblExcess = Convert.ToDouble(IIf(Not txtcashPOP.Value = "", txtcashPOP.Value, "0")) - dblNetPatPayable
 
                 End If
-                Dim dbldifference As Double = Convert.ToDouble(IIf(Not txtcashPOP.Value = "", txtcashPOP.Value, "0")) + Convert.ToDouble(IIf(Not txtcheqPOP.Value = "", txtcheqPOP.Value, "0")) + Convert.ToDouble(IIf(Not txtcreditPOP.Value = "", txtcreditPOP.Value, "0"))
-                If dblCashSettle >= 0 Then
-                    txtreturnamt.Value = FormatNumber(dblCashSettle, Convert.ToInt32(decimalCount), , , False)
-                    txttotalsettle.Value = FormatNumber((dbldifference - Convert.ToDouble(IIf(Not txtreturnamt.Value = "", txtreturnamt.Value, "0"))), Convert.ToInt32(decimalCount), , , False)
+                Dim dblTendered As Double = Convert.ToDouble(IIf(Not txtcashPOP.Value = "", txtcashPOP.Value, "0")) + Convert.ToDouble(IIf(Not txtcheqPOP.Value = "", txtcheqPOP.Value, "0")) + Convert.ToDouble(IIf(Not txtcreditPOP.Value = "", txtcreditPOP.Value, "0"))
+                If dblExcess >= 0 Then
+                    txtreturnamt.Value = FormatNumber(dblExcess, Convert.ToInt32(decimalCount), , , False)
+                    txttotalsettle.Value = FormatNumber((dblTendered - Convert.ToDouble(IIf(Not txtreturnamt.Value = "", txtreturnamt.Value, "0"))), Convert.ToInt32(decimalCount), , , False)
                     lblretnamt.InnerText = "Return Amount"
                 Else
-                    txttotalsettle.Value = FormatNumber(dbldifference, Convert.ToInt32(decimalCount), , , False)
-                    txtreturnamt.Value = FormatNumber(dblCashSettle, Convert.ToInt32(decimalCount), , , False)
+                    txttotalsettle.Value = FormatNumber(dblTendered, Convert.ToInt32(decimalCount), , , False)
+                    txtreturnamt.Value = FormatNumber(dblExcess, Convert.ToInt32(decimalCount), , , False)
                     lblretnamt.InnerText = "Pending Amount"
                 End If
                 ' The separate-cash-collection flag is read only when hdnedit is "S", for the
